@@ -112,6 +112,12 @@ Public Class Frm_main
         For Each editer In System.Diagnostics.Process.GetProcessesByName("BP10Edit")
             editer.Kill()
         Next
+        ' Mono gives every program it runs the runtime's name, so there the command line names the tool.
+        For Each tool In System.Diagnostics.Process.GetProcesses()
+            If System.IO.File.Exists("/proc/" & tool.Id & "/cmdline") AndAlso System.Text.RegularExpressions.Regex.IsMatch(System.IO.File.ReadAllText("/proc/" & tool.Id & "/cmdline"), "(BPTerm10|BP10Edit)\.exe") Then
+                tool.Kill()
+            End If
+        Next
     End Sub
 
     Private Sub Frm_lunch_Load(sender As Object, e As EventArgs) Handles Me.Load

@@ -1,0 +1,70 @@
+Imports System.Reflection
+
+''' <summary>
+''' Drives the programs' forms as a user would: calls their handlers, answers the message boxes
+''' and dialogs they open, and finds the tools they start.
+''' </summary>
+Public Module UI
+    ''' <summary>Calls a handler or other member of a form by name, private ones included.</summary>
+    Public Function [Call](target As Object, name As String, ParamArray args As Object()) As Object
+        Dim m As MethodInfo = target.GetType().GetMethods(BindingFlags.Instance Or BindingFlags.Static Or BindingFlags.Public Or BindingFlags.NonPublic).
+            First(Function(x) x.Name = name AndAlso x.GetParameters().Length = args.Length)
+        Try
+            Return m.Invoke(target, args)
+        Catch ex As TargetInvocationException
+            Throw ex.InnerException
+        End Try
+    End Function
+
+    ''' <summary>The texts of the message boxes that Answer closed.</summary>
+    Public Messages As New List(Of String)
+
+    ''' <summary>
+    ''' Runs action while a timer closes each modal window that opens: a message box is answered
+    ''' with the button whose text is reply (the first button when none matches) and its text
+    ''' kept in Messages; any other window is handed to dialog.
+    ''' </summary>
+    Public Sub Answer(action As Action, Optional reply As String = "OK", Optional dialog As Action(Of Form) = Nothing)
+        Dim seen As New HashSet(Of Form)
+        Dim t As New Timer With {.Interval = 150}
+        AddHandler t.Tick, Sub()
+                               For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                                   If Not f.Modal OrElse seen.Contains(f) Then Continue For
+                                   seen.Add(f)
+                                   If f.GetType().Name = "MessageBoxForm" Then
+                                       Messages.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f)))
+                                       Dim buttons = AllControls(f).OfType(Of Button)().ToList()
+                                       Dim b = If(buttons.FirstOrDefault(Function(x) x.Text.Replace("&", "") = reply), buttons.First())
+                                       b.PerformClick()
+                                   ElseIf dialog IsNot Nothing Then
+                                       dialog(f)
+                                   End If
+                               Next
+                           End Sub
+        t.Start()
+        Try
+            action()
+        Finally
+            t.Stop()
+            t.Dispose()
+        End Try
+    End Sub
+
+    Public Function AllControls(c As Control) As IEnumerable(Of Control)
+        Return c.Controls.Cast(Of Control)().SelectMany(Function(x) {x}.Concat(AllControls(x)))
+    End Function
+
+    ''' <summary>Pumps the message loop for the given time.</summary>
+    Public Sub Pump(milliseconds As Integer)
+        Dim sw = Diagnostics.Stopwatch.StartNew()
+        While sw.ElapsedMilliseconds < milliseconds
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        End While
+    End Sub
+
+    ''' <summary>The running processes whose command line names exe (Mono runs each program as mono-sgen).</summary>
+    Public Function Running(exe As String) As List(Of Process)
+        Return Process.GetProcesses().Where(Function(p) IO.File.Exists("/proc/" & p.Id & "/cmdline") AndAlso IO.File.ReadAllText("/proc/" & p.Id & "/cmdline").Contains(exe)).ToList()
+    End Function
+End Module
