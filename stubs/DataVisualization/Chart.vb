@@ -437,23 +437,18 @@ Public Class Chart
     ''' few pixels of (x, y) inside its plot rectangle, the series drawn last first; else Nothing.
     ''' </summary>
     Public Function HitTest(x As Integer, y As Integer) As HitTestResult
-        Dim result As New HitTestResult
         Dim plot As RectangleF
         For i = Series.Count - 1 To 0 Step -1
             Dim s = Series(i)
-            If s.BorderWidth > 0 Then
-                For Each line In LinesOf(s, ClientRectangle, plot)
-                    For j = 0 To line.Length - 1
-                        If plot.Contains(x, y) AndAlso Near(line(Math.Max(j - 1, 0)), line(j), x, y, 3 + s.BorderWidth / 2) Then
-                            result.ChartElementType = ChartElementType.DataPoint
-                            result.Series = s
-                            Return result
-                        End If
-                    Next
-                Next
+            If s.BorderWidth <= 0 Then Continue For
+            Dim lines = LinesOf(s, ClientRectangle, plot)
+            Dim reach = 3 + s.BorderWidth / 2
+            If plot.Contains(x, y) AndAlso lines.Any(Function(line) Enumerable.Range(0, line.Length).Any(
+                    Function(j) Near(line(Math.Max(j - 1, 0)), line(j), x, y, reach))) Then
+                Return New HitTestResult With {.ChartElementType = ChartElementType.DataPoint, .Series = s}
             End If
         Next
-        Return result
+        Return New HitTestResult
     End Function
 
     Private Shared Function Near(a As PointF, b As PointF, x As Integer, y As Integer, reach As Double) As Boolean
