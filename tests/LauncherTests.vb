@@ -29,7 +29,7 @@ Public Class LauncherTests
         Return False
     End Function
 
-    <Fact(Skip:="BPTerm10 joins the build with its own issue")>
+    <Fact>
     Public Sub L1_TerminalButtonAndTrayItemStartTheTerminal()
         [Call](form, "Button2_Click", form.Bt_term, EventArgs.Empty)
         Assert.True(WaitFor("BPTerm10.exe"))
