@@ -103,6 +103,31 @@ Partial Class Frm_Setting2
         Me.Label15.TabIndex = 7
         Me.Label15.Text = "Max Pressure :"
         '
+        'tb_press
+        '
+        Me.tb_press.LargeChange = 10
+        Me.tb_press.Location = New System.Drawing.Point(175, 15)
+        Me.tb_press.Maximum = 350
+        Me.tb_press.Minimum = 60
+        Me.tb_press.Name = "tb_press"
+        Me.tb_press.Size = New System.Drawing.Size(214, 45)
+        Me.tb_press.SmallChange = 10
+        Me.tb_press.TabIndex = 22
+        Me.tb_press.TickFrequency = 10
+        Me.tb_press.Value = 180
+        '
+        'tb_tem
+        '
+        Me.tb_tem.Location = New System.Drawing.Point(175, 65)
+        Me.tb_tem.Maximum = 420
+        Me.tb_tem.Minimum = 295
+        Me.tb_tem.Name = "tb_tem"
+        Me.tb_tem.Size = New System.Drawing.Size(212, 45)
+        Me.tb_tem.SmallChange = 5
+        Me.tb_tem.TabIndex = 23
+        Me.tb_tem.TickFrequency = 10
+        Me.tb_tem.Value = 295
+        '
         'nud_press
         '
         Me.nud_press.Increment = New Decimal(New Integer() {10, 0, 0, 0})
@@ -260,31 +285,6 @@ Partial Class Frm_Setting2
         Me.chb_usb.TabIndex = 10
         Me.chb_usb.Text = "USB"
         Me.chb_usb.UseVisualStyleBackColor = True
-        '
-        'tb_press
-        '
-        Me.tb_press.LargeChange = 10
-        Me.tb_press.Location = New System.Drawing.Point(175, 15)
-        Me.tb_press.Maximum = 350
-        Me.tb_press.Minimum = 60
-        Me.tb_press.Name = "tb_press"
-        Me.tb_press.Size = New System.Drawing.Size(214, 45)
-        Me.tb_press.SmallChange = 10
-        Me.tb_press.TabIndex = 22
-        Me.tb_press.TickFrequency = 10
-        Me.tb_press.Value = 180
-        '
-        'tb_tem
-        '
-        Me.tb_tem.Location = New System.Drawing.Point(175, 65)
-        Me.tb_tem.Maximum = 420
-        Me.tb_tem.Minimum = 295
-        Me.tb_tem.Name = "tb_tem"
-        Me.tb_tem.Size = New System.Drawing.Size(212, 45)
-        Me.tb_tem.SmallChange = 5
-        Me.tb_tem.TabIndex = 23
-        Me.tb_tem.TickFrequency = 10
-        Me.tb_tem.Value = 295
         '
         'chb_sound
         '

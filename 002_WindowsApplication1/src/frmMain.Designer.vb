@@ -56,7 +56,6 @@ Partial Class frmMain
         Me.Panel1 = New System.Windows.Forms.Panel()
         Me.lst_result = New System.Windows.Forms.ListBox()
         Me.lb_timeMode = New System.Windows.Forms.Label()
-        Me.Timer1 = New System.Windows.Forms.Timer(Me.components)
         Me.Timer3 = New System.Windows.Forms.Timer(Me.components)
         Me.ToolStrip1.SuspendLayout()
         Me.StatusStrip1.SuspendLayout()
@@ -133,7 +132,7 @@ Partial Class frmMain
         'ToolStripStatusLabel1
         '
         Me.ToolStripStatusLabel1.Name = "ToolStripStatusLabel1"
-        Me.ToolStripStatusLabel1.Text = "Study No.:"
+        Me.ToolStripStatusLabel1.Text = "Animal No.:"
         '
         'tss_studyNo
         '
@@ -188,9 +187,9 @@ Partial Class frmMain
         ChartArea1.AxisX.Maximum = 4000.0R
         ChartArea1.AxisX.Minimum = 0.0R
         ChartArea1.AxisY.Maximum = 400.0R
-        ChartArea1.AxisY.Minimum = -300.0R
-        ChartArea1.AxisY2.Maximum = 800.0R
-        ChartArea1.AxisY2.Minimum = -200.0R
+        ChartArea1.AxisY.Minimum = -200.0R
+        ChartArea1.AxisY2.Maximum = 100.0R
+        ChartArea1.AxisY2.Minimum = -20.0R
         ChartArea1.Name = "ChartArea1"
         Me.Chart1.ChartAreas.Add(ChartArea1)
         Me.Chart1.Location = New System.Drawing.Point(12, 30)
@@ -256,10 +255,6 @@ Partial Class frmMain
         Me.lb_timeMode.TabIndex = 5
         Me.lb_timeMode.Visible = False
         '
-        'Timer1
-        '
-        Me.Timer1.Interval = 100
-        '
         'Timer3
         '
         Me.Timer3.Interval = 1000
@@ -313,6 +308,5 @@ Partial Class frmMain
     Friend WithEvents Panel1 As System.Windows.Forms.Panel
     Friend WithEvents lst_result As System.Windows.Forms.ListBox
     Friend WithEvents lb_timeMode As System.Windows.Forms.Label
-    Friend WithEvents Timer1 As System.Windows.Forms.Timer
     Friend WithEvents Timer3 As System.Windows.Forms.Timer
 End Class
