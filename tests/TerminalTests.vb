@@ -234,18 +234,22 @@ Public Class TerminalTests
     End Sub
 
     <Fact>
-    Public Sub T6_TwoStageScheduleAtOneMinuteRunsItsMeasurementsAndEnds()
+    Public Sub T6_TwoStageScheduleAtOneMinuteIsSavedImportedRunAndEnds()
         Open()
         Dialog(Of Frm_timeMode)(main.tsb_timeMode, Sub(f)
                                                       f.cb_interval.SelectedIndex = 0
                                                       f.cb_cycles.SelectedIndex = 1
                                                       f.bt_add.PerformClick()
                                                       f.bt_add.PerformClick()
+                                                      f.bt_save.PerformClick()
+                                                      f.bt_clear.PerformClick()
+                                                      f.bt_import.PerformClick()
                                                       f.bt_execute.PerformClick()
                                                   End Sub)
         Assert.True(main.timeModeFlag)
         Assert.True(main.Timer3.Enabled)
         Assert.Equal(2, main.timeStageCount)
+        Assert.Equal("0,1,1;1,1,1;", Global.WindowsApplication1.My.MySettings.Default.CONFIGURATION)
         For Each stage In {1, 2}
             Assert.True(WaitFor(Function() main.lst_result.Items.Count = stage + 1))
             Assert.Equal(stage, main.timenode + 1)
