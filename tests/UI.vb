@@ -29,7 +29,7 @@ Public Module UI
         Dim t As New Timer With {.Interval = 150}
         AddHandler t.Tick, Sub()
                                For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                                   If Not f.Modal OrElse seen.Contains(f) Then Continue For
+                                   If Not f.Modal OrElse Not f.Visible OrElse seen.Contains(f) Then Continue For
                                    seen.Add(f)
                                    If f.GetType().Name = "MessageBoxForm" Then
                                        Messages.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f)))
@@ -49,6 +49,23 @@ Public Module UI
             t.Dispose()
         End Try
     End Sub
+
+    ''' <summary>
+    ''' A dialog answer for Answer: types path into Mono's open or save file dialog (several quoted
+    ''' paths for a multiple choice) or sets it in its folder dialog, and confirms, once the dialog
+    ''' runs (message boxes it shows then get answered too).
+    ''' </summary>
+    Public Function Pick(path As String) As Action(Of Form)
+        Return Sub(f) f.BeginInvoke(Sub()
+                                        Dim owner = f.GetType().GetField("owner", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f)
+                                        If TypeOf owner Is FolderBrowserDialog Then
+                                            DirectCast(owner, FolderBrowserDialog).SelectedPath = path
+                                        Else
+                                            DirectCast(GetType(FileDialog).GetField("fileNameComboBox", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(owner), ComboBox).Text = path
+                                        End If
+                                        AllControls(f).OfType(Of Button)().First(Function(b) {"OK", "Open", "Save"}.Contains(b.Text)).PerformClick()
+                                    End Sub)
+    End Function
 
     Public Function AllControls(c As Control) As IEnumerable(Of Control)
         Return c.Controls.Cast(Of Control)().SelectMany(Function(x) {x}.Concat(AllControls(x)))

@@ -324,7 +324,11 @@ Partial Public Class frm_Edit
 
                     currIndex = currItem.Index
 
-                    If currIndex >= 1 Then
+                    If FileListView.Focused Then
+                        ' Under Mono the focused list has moved its selection itself (without wrapping)
+                        ' before this runs.
+                        tmpItem = currItem
+                    ElseIf currIndex >= 1 Then
                         tmpItem = FileListView.Items(currIndex - 1)
                     Else
                         tmpItem = FileListView.Items(FileListView.Items.Count - 1)
@@ -340,6 +344,7 @@ Partial Public Class frm_Edit
                 FileListView.Focus()
                 currItem.Selected = False
                 tmpItem.Selected = True
+                tmpItem.Focused = True
                 FileHandle(folderPath & "/" & tmpItem.Text)
 
             End If
@@ -359,7 +364,9 @@ Partial Public Class frm_Edit
 
                     currIndex2 = currItem2.Index
 
-                    If currIndex2 <= FileListView.Items.Count - 1 - 1 Then
+                    If FileListView.Focused Then
+                        tmpItem2 = currItem2
+                    ElseIf currIndex2 <= FileListView.Items.Count - 1 - 1 Then
                         tmpItem2 = FileListView.Items(currIndex2 + 1)
                     Else
                         tmpItem2 = FileListView.Items(0)
@@ -376,6 +383,7 @@ Partial Public Class frm_Edit
                 FileListView.Focus()
                 currItem2.Selected = False
                 tmpItem2.Selected = True
+                tmpItem2.Focused = True
                 FileHandle(folderPath & "/" & tmpItem2.Text)
             End If
 

@@ -626,6 +626,8 @@ Partial Public Class frm_Edit
         ' Prints only when the dialog is confirmed; the page content is drawn by PrintDocument1's
         ' handlers.
         If PrintDialog1.ShowDialog = System.Windows.Forms.DialogResult.OK Then
+            ' Mono's print preview leaves its own controller on the document: print through the standard one.
+            PrintDocument1.PrintController = New Printing.StandardPrintController()
             PrintDocument1.Print()
         End If
     End Sub

@@ -79,6 +79,12 @@ static int trash(const char *path)
     else snprintf(base, sizeof base, "%s/.local/share/Trash", getenv("HOME") ? getenv("HOME") : "");
     snprintf(files, sizeof files, "%s/files", base);
     snprintf(info, sizeof info, "%s/info", base);
+    for (char *p = base + 1; *p; p++) /* the trash and the folders above it, as needed */
+        if (*p == '/') {
+            *p = 0;
+            mkdir(base, 0700);
+            *p = '/';
+        }
     mkdir(base, 0700);
     mkdir(files, 0700);
     mkdir(info, 0700);
