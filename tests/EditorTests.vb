@@ -178,10 +178,16 @@ Public Class EditorTests
         Assert.EndsWith(names(2), f.Text)
         XKey("Up")
         Assert.EndsWith(names(1), f.Text)
-        ' A click on an item shows it.
-        Dim last = f.FileListView.Items(3).Bounds
-        [Call](f, "FileListView_MouseDown", f.FileListView, New MouseEventArgs(MouseButtons.Left, 1, last.X + 5, last.Y + last.Height \ 2, 0))
+        ' Past either end the move wraps around.
+        XKey("Up")
+        XKey("Up")
         Assert.EndsWith(names(3), f.Text)
+        XKey("Down")
+        Assert.EndsWith(names(0), f.Text)
+        ' A click on an item shows it.
+        Dim item = f.FileListView.Items(2).Bounds
+        [Call](f, "FileListView_MouseDown", f.FileListView, New MouseEventArgs(MouseButtons.Left, 1, item.X + 5, item.Y + item.Height \ 2, 0))
+        Assert.EndsWith(names(2), f.Text)
     End Sub
 
     <Fact>

@@ -82,6 +82,14 @@ Public Module UI
 
     ''' <summary>The running processes whose command line names exe (Mono runs each program as mono-sgen).</summary>
     Public Function Running(exe As String) As List(Of Process)
-        Return Process.GetProcesses().Where(Function(p) IO.File.Exists("/proc/" & p.Id & "/cmdline") AndAlso IO.File.ReadAllText("/proc/" & p.Id & "/cmdline").Contains(exe)).ToList()
+        Return Process.GetProcesses().Where(Function(p) CommandLine(p.Id).Contains(exe)).ToList()
+    End Function
+
+    Private Function CommandLine(pid As Integer) As String
+        Try
+            Return IO.File.ReadAllText("/proc/" & pid & "/cmdline")
+        Catch ex As IO.IOException
+            Return ""  ' the process has ended meanwhile
+        End Try
     End Function
 End Module

@@ -322,13 +322,13 @@ Partial Public Class frm_Edit
 
                     currItem = FileListView.SelectedItems(0)
 
+                    ' Under Mono the focused list has already moved its selection itself, without
+                    ' wrapping, before this runs: the move starts from the item of the file on show.
+                    If FileListView.Focused Then currItem = If(FileListView.Items.Cast(Of ListViewItem)().FirstOrDefault(Function(i) i.Text = IO.Path.GetFileName(openFile._FilePath)), currItem)
+
                     currIndex = currItem.Index
 
-                    If FileListView.Focused Then
-                        ' Under Mono the focused list has moved its selection itself (without wrapping)
-                        ' before this runs.
-                        tmpItem = currItem
-                    ElseIf currIndex >= 1 Then
+                    If currIndex >= 1 Then
                         tmpItem = FileListView.Items(currIndex - 1)
                     Else
                         tmpItem = FileListView.Items(FileListView.Items.Count - 1)
@@ -362,11 +362,11 @@ Partial Public Class frm_Edit
 
                     currItem2 = FileListView.SelectedItems(0)
 
+                    If FileListView.Focused Then currItem2 = If(FileListView.Items.Cast(Of ListViewItem)().FirstOrDefault(Function(i) i.Text = IO.Path.GetFileName(openFile._FilePath)), currItem2)
+
                     currIndex2 = currItem2.Index
 
-                    If FileListView.Focused Then
-                        tmpItem2 = currItem2
-                    ElseIf currIndex2 <= FileListView.Items.Count - 1 - 1 Then
+                    If currIndex2 <= FileListView.Items.Count - 1 - 1 Then
                         tmpItem2 = FileListView.Items(currIndex2 + 1)
                     Else
                         tmpItem2 = FileListView.Items(0)

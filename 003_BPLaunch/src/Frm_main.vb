@@ -114,9 +114,11 @@ Public Class Frm_main
         Next
         ' Mono gives every program it runs the runtime's name, so there the command line names the tool.
         For Each tool In System.Diagnostics.Process.GetProcesses()
-            If System.IO.File.Exists("/proc/" & tool.Id & "/cmdline") AndAlso System.Text.RegularExpressions.Regex.IsMatch(System.IO.File.ReadAllText("/proc/" & tool.Id & "/cmdline"), "(BPTerm10|BP10Edit)\.exe") Then
-                tool.Kill()
-            End If
+            Try
+                If System.Text.RegularExpressions.Regex.IsMatch(System.IO.File.ReadAllText("/proc/" & tool.Id & "/cmdline"), "(BPTerm10|BP10Edit)\.exe") Then tool.Kill()
+            Catch ex As System.IO.IOException
+                ' No /proc (Windows), or the process has ended meanwhile.
+            End Try
         Next
     End Sub
 
