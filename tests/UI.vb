@@ -61,6 +61,9 @@ Public Module UI
                                         If TypeOf owner Is FolderBrowserDialog Then
                                             DirectCast(owner, FolderBrowserDialog).SelectedPath = path
                                         Else
+                                            ' first into the file's folder: from a virtual folder (Desktop, where Mono starts when its last folder is gone) a typed path is not taken
+                                            Dim view = GetType(FileDialog).GetField("mwfFileView", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(owner)
+                                            view.GetType().GetMethod("ChangeDirectory", {GetType(Object), GetType(String)}).Invoke(view, {Nothing, IO.Path.GetDirectoryName(path.Split(""""c).First(Function(s) s.Trim() <> ""))})
                                             DirectCast(GetType(FileDialog).GetField("fileNameComboBox", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(owner), ComboBox).Text = path
                                         End If
                                         AllControls(f).OfType(Of Button)().First(Function(b) {"OK", "Open", "Save"}.Contains(b.Text)).PerformClick()
