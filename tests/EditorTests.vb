@@ -121,7 +121,8 @@ Public Class EditorTests
     End Sub
 
     Private Shared Sub Xdotool(args As String)
-        Process.Start(New ProcessStartInfo("xdotool", args) With {.UseShellExecute = False, .RedirectStandardError = True}).WaitForExit()
+        Dim p = Process.Start(New ProcessStartInfo("xdotool", args) With {.UseShellExecute = False, .RedirectStandardError = True})
+        If Not p.WaitForExit(10000) Then p.Kill()  ' a focus that never comes fails the test, not the run
     End Sub
 
     ''' <summary>
