@@ -14,10 +14,9 @@ Public Class Recordings
     Public Shared ReadOnly ScratchRoot As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "scratch")
 
     Public Sub New()
-        ' Files go, folders stay: Mono's file dialog starts in the last folder it saw.
         For Each d In {Folder, ScratchRoot}
+            If Directory.Exists(d) Then Directory.Delete(d, True)
             Directory.CreateDirectory(d)
-            Array.ForEach(Directory.GetFiles(d, "*", SearchOption.AllDirectories), AddressOf File.Delete)
         Next
         ' SBP 130, MBP 100, DBP 85 at 500 bpm; SBP 135, MBP 105, DBP 90; a rat's at 250 bpm; no pulses.
         Make("rec1.dat", "A001", "25/01/02", "12:00:00", 1800, 20)
@@ -506,13 +505,9 @@ Public Class EditorTests
         Dim pages = 0
         Answer(Sub() f.PrintToolStripMenuItem1.PerformClick(), dialog:=Sub(d)
                                                                            Dim c = AllControls(d).OfType(Of PrintPreviewControl)().Single()
-                                                                           Dim infos As Array = Nothing
-                                                                           For i = 1 To 50
-                                                                               Pump(100)
-                                                                               infos = TryCast(GetType(PrintPreviewControl).GetField("page_infos", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(c), Array)
-                                                                               If infos IsNot Nothing Then Exit For
-                                                                           Next
-                                                                           pages = infos.Length
+                                                                           Dim infos = Function() TryCast(GetType(PrintPreviewControl).GetField("page_infos", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(c), Array)
+                                                                           WaitFor(Function() infos() IsNot Nothing)
+                                                                           pages = infos().Length
                                                                            d.Close()
                                                                        End Sub)
         Assert.Equal(2, pages)
@@ -520,10 +515,7 @@ Public Class EditorTests
         Dim pdf = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
         Dim before = If(Directory.Exists(pdf), Directory.GetFiles(pdf).Length, 0)
         Answer(Sub() f.PrintToolStripMenuItem.PerformClick(), dialog:=Sub(d) AllControls(d).OfType(Of Button)().First(Function(b) b.Text = "OK").PerformClick())
-        For i = 1 To 100
-            If Directory.Exists(pdf) AndAlso Directory.GetFiles(pdf).Length > before Then Exit For
-            Threading.Thread.Sleep(200)
-        Next
+        WaitFor(Function() Directory.Exists(pdf) AndAlso Directory.GetFiles(pdf).Length > before, 20000)
         Assert.Equal(before + 1, Directory.GetFiles(pdf).Length)
     End Sub
 

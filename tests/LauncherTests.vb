@@ -21,30 +21,26 @@ Public Class LauncherTests
         form.Dispose()
     End Sub
 
-    Private Function WaitFor(exe As String) As Boolean
-        For i = 1 To 100
-            If Running(exe).Count > 0 Then Return True
-            Pump(100)
-        Next
-        Return False
+    Private Function Started(exe As String) As Boolean
+        Return WaitFor(Function() Running(exe).Count > 0, 10000)
     End Function
 
     <Fact>
     Public Sub L1_TerminalButtonAndTrayItemStartTheTerminal()
         [Call](form, "Button2_Click", form.Bt_term, EventArgs.Empty)
-        Assert.True(WaitFor("BPTerm10.exe"))
+        Assert.True(Started("BPTerm10.exe"))
         Running("BPTerm10.exe").ForEach(Sub(p) p.Kill())
         form.ToolStripMenuItem1.PerformClick()
-        Assert.True(WaitFor("BPTerm10.exe"))
+        Assert.True(Started("BPTerm10.exe"))
     End Sub
 
     <Fact>
     Public Sub L2_EditorButtonAndTrayItemStartTheEditor()
         form.Bt_edit.PerformClick()
-        Assert.True(WaitFor("BP10Edit.exe"))
+        Assert.True(Started("BP10Edit.exe"))
         Running("BP10Edit.exe").ForEach(Sub(p) p.Kill())
         form.ToolStripMenuItem2.PerformClick()
-        Assert.True(WaitFor("BP10Edit.exe"))
+        Assert.True(Started("BP10Edit.exe"))
     End Sub
 
     <Fact>
@@ -80,7 +76,7 @@ Public Class LauncherTests
     <Fact>
     Public Sub L5_TrayExitClosesAndEndsBothTools()
         form.Bt_edit.PerformClick()
-        Assert.True(WaitFor("BP10Edit.exe"))
+        Assert.True(Started("BP10Edit.exe"))
         form.ToolStripMenuItem5.PerformClick()
         Pump(500)
         Assert.True(form.IsDisposed Or Not form.Visible)

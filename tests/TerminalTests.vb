@@ -36,15 +36,6 @@ Public Class TerminalTests
         Return main
     End Function
 
-    Private Shared Function WaitFor(condition As Func(Of Boolean), Optional milliseconds As Integer = 5000) As Boolean
-        Dim sw = Diagnostics.Stopwatch.StartNew()
-        While Not condition()
-            If sw.ElapsedMilliseconds > milliseconds Then Return False
-            Pump(20)
-        End While
-        Return True
-    End Function
-
     ''' <summary>
     ''' Answers the modal dialog that click opens with act, once the dialog has finished loading
     ''' (Frm_Ani_Setting pumps messages while its Load waits for the device).

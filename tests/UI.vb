@@ -83,6 +83,16 @@ Public Module UI
         End While
     End Sub
 
+    ''' <summary>Pumps the message loop until condition holds (True) or the time is up (False).</summary>
+    Public Function WaitFor(condition As Func(Of Boolean), Optional milliseconds As Integer = 5000) As Boolean
+        Dim sw = Diagnostics.Stopwatch.StartNew()
+        While Not condition()
+            If sw.ElapsedMilliseconds > milliseconds Then Return False
+            Pump(20)
+        End While
+        Return True
+    End Function
+
     ''' <summary>The running processes whose command line names exe (Mono runs each program as mono-sgen).</summary>
     Public Function Running(exe As String) As List(Of Process)
         Return Process.GetProcesses().Where(Function(p) CommandLine(p.Id).Contains(exe)).ToList()
