@@ -212,7 +212,6 @@ Public Class frmMain
     ''' cleared for the next one.
     ''' </summary>
     Private Sub ShowResult()
-        If Not dataReadyFlag Then Exit Sub
         Dim t As Date = Date.ParseExact(Encoding.ASCII.GetString(startTime), "yy/MM/ddHH:mm:ss", CultureInfo.InvariantCulture)
         resultNo += 1
         With resultStruct

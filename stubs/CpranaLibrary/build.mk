@@ -3,6 +3,6 @@
 # the first, so both load one library and the data handed in reaches the analysis.
 NATIVE += $(OUT)/CpranaLibrary.dll $(OUT)/CpranaLibrary.DLL
 $(OUT)/CpranaLibrary.dll: CpranaLibrary/cprana.c
-	mkdir -p $(OUT) && $(CC) $(CFLAGS) -o $@ $<
+	$(CC) $(CFLAGS) -o $@ $<
 $(OUT)/CpranaLibrary.DLL: $(OUT)/CpranaLibrary.dll
 	ln -sf CpranaLibrary.dll $@

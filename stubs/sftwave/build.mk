@@ -1,4 +1,4 @@
 # sftwave stand-in: the wave renderer, as sftwave.dll.
 NATIVE += $(OUT)/sftwave.dll
 $(OUT)/sftwave.dll: sftwave/sftwave.c
-	mkdir -p $(OUT) && $(CC) $(CFLAGS) -o $@ $<
+	$(CC) $(CFLAGS) -o $@ $<

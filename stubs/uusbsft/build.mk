@@ -1,4 +1,4 @@
 # uusbsft stand-in: the USB driver and the measuring device behind it, as uusbsft.dll.
 NATIVE += $(OUT)/uusbsft.dll
 $(OUT)/uusbsft.dll: uusbsft/uusbsft.c
-	mkdir -p $(OUT) && $(CC) $(CFLAGS) -o $@ $< -lpthread -lm
+	$(CC) $(CFLAGS) -o $@ $< -lpthread -lm
