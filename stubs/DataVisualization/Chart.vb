@@ -2,7 +2,8 @@
 ' BP10Edit's two charts and BPTerm10's Display. Mono's copy throws NotImplementedException from
 ' Chart.BeginInit and no package serves the control. This one holds only the members the programs
 ' use, keeps their object model, and draws each series as a line in its colour and width within its
-' area's InnerPlotPosition over the area's back colour: no labels, legends or grid.
+' area's InnerPlotPosition over the area's back colour, over the major grid of the primary axes
+' where it is enabled with an interval: no labels or legends.
 Imports System.Collections.ObjectModel
 Imports System.ComponentModel
 
@@ -60,8 +61,30 @@ Public Class LabelStyle
 End Class
 
 Public Class Grid
-    Public Property Enabled As Boolean = True
+    Friend Owner As Axis
+    Private shown As Boolean = True, every As Double
+
+    Public Property Enabled As Boolean
+        Get
+            Return shown
+        End Get
+        Set(value As Boolean)
+            shown = value
+            If Owner IsNot Nothing Then Owner.Area.Changed()
+        End Set
+    End Property
+
+    ''' <summary>The values between two lines; 0 draws none.</summary>
     Public Property Interval As Double
+        Get
+            Return every
+        End Get
+        Set(value As Double)
+            every = value
+            If Owner IsNot Nothing Then Owner.Area.Changed()
+        End Set
+    End Property
+
     Public Property LineColor As Color = Color.Black
     Public Property LineDashStyle As ChartDashStyle
 End Class
@@ -124,7 +147,7 @@ Public Class Axis
     Public Property TitleFont As Font
     Public Property TitleForeColor As Color
     Public ReadOnly Property LabelStyle As New LabelStyle
-    Public ReadOnly Property MajorGrid As New Grid
+    Public ReadOnly Property MajorGrid As New Grid With {.Owner = Me}
     Public ReadOnly Property MinorGrid As New Grid
     Public ReadOnly Property MajorTickMark As New TickMark
     Public ReadOnly Property ScrollBar As New AxisScrollBar
@@ -192,6 +215,25 @@ Public Class Axis
             scale = -plot.Height / (high - low)
             offset = plot.Bottom - low * scale
         End If
+    End Sub
+
+    ''' <summary>
+    ''' A line across plot at every multiple of MajorGrid.Interval within the shown range, when the
+    ''' major grid is enabled and its interval is above 0.
+    ''' </summary>
+    Friend Sub DrawGrid(g As Graphics, plot As RectangleF)
+        Dim every = MajorGrid.Interval
+        If Not MajorGrid.Enabled OrElse every <= 0 Then Return
+        Dim scale, offset As Double
+        GetMapping(plot, scale, offset)
+        Dim low = (If(horizontal, plot.Left, plot.Bottom) - offset) / scale
+        Dim high = (If(horizontal, plot.Right, plot.Top) - offset) / scale
+        Using pen As New Pen(MajorGrid.LineColor)
+            For k = Math.Ceiling(low / every) To Math.Floor(high / every)
+                Dim at = CSng(offset + k * every * scale)
+                If horizontal Then g.DrawLine(pen, at, plot.Top, at, plot.Bottom) Else g.DrawLine(pen, plot.Left, at, plot.Right, at)
+            Next
+        End Using
     End Sub
 End Class
 
@@ -489,17 +531,20 @@ Public Class Chart
     End Function
 
     ''' <summary>
-    ''' Fills bounds with BackColor and each area's plot rectangle with its BackColor, then draws
-    ''' every series as lines clipped to its plot rectangle.
+    ''' Fills bounds with BackColor and each area's plot rectangle with its BackColor and the grid of
+    ''' its AxisX and AxisY, then draws every series as lines clipped to its plot rectangle.
     ''' </summary>
     Friend Sub Draw(g As Graphics, bounds As Rectangle)
         Using brush As New SolidBrush(BackColor)
             g.FillRectangle(brush, bounds)
         End Using
         For Each area In ChartAreas
+            Dim areaPlot = area.PlotRectangle(bounds)
             Using brush As New SolidBrush(area.BackColor)
-                g.FillRectangle(brush, area.PlotRectangle(bounds))
+                g.FillRectangle(brush, areaPlot)
             End Using
+            area.AxisX.DrawGrid(g, areaPlot)
+            area.AxisY.DrawGrid(g, areaPlot)
         Next
         Dim plot As RectangleF
         For Each s In Series
