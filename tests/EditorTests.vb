@@ -109,6 +109,19 @@ Public Class EditorTests
         Answer(Sub() f.OpenToolStripMenuItem.PerformClick(), dialog:=Pick(If(paths.Length = 1, paths(0), String.Join(" ", paths.Select(Function(p) """" & p & """")))))
     End Sub
 
+    ''' <summary>
+    ''' Opens a scratch copy of rec1 in a folder named name and moves its SBP marker 30 samples
+    ''' right (key 1, Right, Enter), as E5 does; returns the folder.
+    ''' </summary>
+    Private Function OpenWithSbpMoved(name As String) As String
+        Dim d = Recordings.Scratch(name, "rec1.dat")
+        Open(Path.Combine(d, "rec1.dat"))
+        Key(Keys.D1)
+        Key(Enumerable.Repeat(Keys.Right, 30).ToArray())
+        Key(Keys.Enter)
+        Return d
+    End Function
+
     Private Sub OpenFolder(folder As String)
         Answer(Sub() f.OpenDirToolStripMenuItem.PerformClick(), dialog:=Pick(folder))
     End Sub
@@ -292,11 +305,7 @@ Public Class EditorTests
 
     <Fact>
     Public Sub E7_SaveTheEditedRecordingAsANewCopy()
-        Dim d = Recordings.Scratch("E7", "rec1.dat")
-        Open(Path.Combine(d, "rec1.dat"))
-        Key(Keys.D1)
-        Key(Enumerable.Repeat(Keys.Right, 30).ToArray())
-        Key(Keys.Enter)
+        Dim d = OpenWithSbpMoved("E7")
         Messages.Clear()
         Answer(Sub() Key(Keys.S), "Yes")
         Answer(Sub() f.SaveToolStripMenuItem.PerformClick(), "No")
@@ -449,11 +458,7 @@ Public Class EditorTests
 
     <Fact>
     Public Sub E13_AuditTrailComparesExportsAndClears()
-        Dim d = Recordings.Scratch("E13", "rec1.dat")
-        Open(Path.Combine(d, "rec1.dat"))
-        Key(Keys.D1)
-        Key(Enumerable.Repeat(Keys.Right, 30).ToArray())
-        Key(Keys.Enter)
+        Dim d = OpenWithSbpMoved("E13")
         Answer(Sub() f.Save_ToolStripButton2.PerformClick(), "Yes")
         Open(Path.Combine(d, "rec1.dat"))
         Dim csv = Path.Combine(d, "audit.csv")
