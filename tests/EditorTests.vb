@@ -201,6 +201,14 @@ Public Class EditorTests
         Dim item = f.FileListView.Items(2).Bounds
         [Call](f, "FileListView_MouseDown", f.FileListView, New MouseEventArgs(MouseButtons.Left, 1, item.X + 5, item.Y + item.Height \ 2, 0))
         Assert.EndsWith(names(2), f.Text)
+        ' A recording in a subfolder is listed with that folder and a click opens it from there.
+        Dim d = Recordings.Scratch("E2", "rec3.dat")
+        Directory.CreateDirectory(Path.Combine(d, "sub"))
+        File.Copy(rec1, Path.Combine(d, "sub", "rec1.dat"), True)
+        OpenFolder(d)
+        item = f.FileListView.Items.Cast(Of ListViewItem)().Single(Function(i) i.Text.EndsWith("rec1.dat")).Bounds
+        Answer(Sub() [Call](f, "FileListView_MouseDown", f.FileListView, New MouseEventArgs(MouseButtons.Left, 1, item.X + 5, item.Y + item.Height \ 2, 0)))
+        Assert.Equal("A001", f.lb_no.Text.TrimEnd(ChrW(0)))
     End Sub
 
     <Fact>
@@ -461,14 +469,20 @@ Public Class EditorTests
         Dim d = OpenWithSbpMoved("E13")
         Answer(Sub() f.Save_ToolStripButton2.PerformClick(), "Yes")
         Open(Path.Combine(d, "rec1.dat"))
+        ' The copy's study no. changed at its first byte (24), and byte 80 after the comment: one row, Study No.
+        Dim copy = File.ReadAllBytes(Path.Combine(d, "rec1_m1.dat"))
+        copy(24) = Asc("T")
+        copy(80) = 1
+        File.WriteAllBytes(Path.Combine(d, "rec1_m1.dat"), copy)
+        Dim nuls = New String(ChrW(0), 5)
         Dim csv = Path.Combine(d, "audit.csv")
         Dim rows As String()() = Nothing
         Messages.Clear()
         Answer(Sub() f.AuditTrailToolStripMenuItem1.PerformClick(),
                dialog:=Audit(Path.Combine(d, "rec1_m1.dat"), csv, Sub(a) rows = a.m_lv_DataDiff.Items.Cast(Of ListViewItem)().Select(Function(i) i.SubItems.Cast(Of ListViewItem.ListViewSubItem)().Select(Function(s) s.Text).ToArray()).ToArray()))
-        Assert.Equal({({"SBP", "130", "128"}), ({"DBP", "85", "86"}), ({"Sk0", "1800", "1830"})}, rows)
+        Assert.Equal({({"Study No.", "S01" & nuls, "T01" & nuls}), ({"SBP", "130", "128"}), ({"DBP", "85", "86"}), ({"Sk0", "1800", "1830"})}, rows)
         Assert.Equal("Export successful！", Messages.Last())
-        Assert.Equal({"""Detail"",""Souce File"",""Target File""", """SBP"",""130"",""128""", """DBP"",""85"",""86""", """Sk0"",""1800"",""1830"""}, File.ReadAllLines(csv))
+        Assert.Equal({"""Detail"",""Souce File"",""Target File""", """Study No."",""S01" & nuls & """,""T01" & nuls & """", """SBP"",""130"",""128""", """DBP"",""85"",""86""", """Sk0"",""1800"",""1830"""}, File.ReadAllLines(csv))
         Assert.True(cleared)
     End Sub
 
@@ -476,11 +490,12 @@ Public Class EditorTests
     Public Sub E14_ReproduceAppliesTheCsvToTheOpenRecording()
         Open(rec1)
         Dim csv = Path.Combine(Recordings.ScratchRoot, "reproduce.csv")
-        File.WriteAllLines(csv, {"""Detail"",""Souce File"",""Target File""", """Animal No."",""A001"",""B777""", """DBP ON/OFF"",""ON"",""OFF""", """Sk0"",""1800"",""1830"""})
+        File.WriteAllLines(csv, {"""Detail"",""Souce File"",""Target File""", """Animal No."",""A001"",""B777""", """Comment"",""synthetic"",""left, right""", """DBP ON/OFF"",""ON"",""OFF""", """Sk0"",""1800"",""1830"""})
         Messages.Clear()
         Answer(Sub() f.ReproducedToolStripMenuItem.PerformClick(), dialog:=Pick(csv))
         Assert.Equal(" CSV processing completed！", Messages.Last())
         Assert.Equal("B777", Text.Encoding.ASCII.GetString(f.openFile.fm, 16, 4))
+        Assert.Equal("left, right", Text.Encoding.ASCII.GetString(f.openFile.fm, 48, 11))
         Assert.Equal(0, f.openFile.bpmf)
         Assert.Equal(1830, f.openFile._sk0)
         Assert.Equal("128", f.lb_sbp.Text)
@@ -567,6 +582,11 @@ Public Class EditorTests
         Answer(Sub() f.ReproducedToolStripMenuItem.PerformClick(), dialog:=Pick(csv))
         Assert.StartsWith("CSV file format error!", Messages.Last())
         Assert.Equal(1800, f.openFile._sk0)
+        ' A value that is no number is refused with its line; the other rows still apply.
+        File.WriteAllLines(csv, {"""Detail"",""Souce File"",""Target File""", """SBP"",""130"",""abc""", """Sk0"",""1800"",""1830"""})
+        Answer(Sub() f.ReproducedToolStripMenuItem.PerformClick(), dialog:=Pick(csv))
+        Assert.Contains("CSV file format error! Line 2: ""SBP"",""130"",""abc""", Messages)
+        Assert.Equal(1830, f.openFile._sk0)
         Dim rows = -1
         ' An audit trail target of another size is refused before any comparison.
         Answer(Sub() f.AuditTrailToolStripMenuItem1.PerformClick(),

@@ -242,7 +242,7 @@ Public Class FileProcessing
             If src(cp1) = &HFF Then
                 delta = -1
             Else
-                delta = src(cp1)
+                delta = CSByte(src(cp1) - If(src(cp1) > &H7F, 256, 0))
             End If
             cp1 += 1
             If (delta And 1) <> 0 Then

@@ -88,7 +88,7 @@ Public Class Frm_Ani_Setting
         Dim bytes() As Byte
         Dim str_len As Integer
         bytes = System.Text.Encoding.ASCII.GetBytes(str)
-        str_len = str.Length
+        str_len = bytes.Length
 
         For i As Integer = 0 To lim_len - 1
             If (i < str_len) Then

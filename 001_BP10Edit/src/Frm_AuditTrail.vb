@@ -50,8 +50,7 @@ Public Class Frm_AuditTrail
    
     Private Sub m_bt_Browse_Click(sender As Object, e As EventArgs) Handles m_bt_Browse.Click
 
-        ' A cancelled dialog skips this block, but the comparison below still runs on whatever
-        ' target text is already present; an empty path fails File.Exists and gives both warnings.
+        ' A cancelled dialog leaves the target and its rows as they are and compares nothing.
         If OpenFileDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
             m_tb_TargetFilePath.Text = ""
             m_lv_DataDiff.Items.Clear()
@@ -65,6 +64,8 @@ Public Class Frm_AuditTrail
             ' Only an existing file reaches this text box, and the box is disabled, so Browse is
             ' the only way to set it.
             m_tb_TargetFilePath.Text = OpenFileDialog1.FileName
+        Else
+            Return
         End If
 
         Dim result As ComparisonResult = CompareFiles(m_tb_CurrentFilePath.Text, m_tb_TargetFilePath.Text)
@@ -95,7 +96,7 @@ Public Class Frm_AuditTrail
                     ' per field, so if offsets 18, 19 and 20 all differ, the first field still
                     ' gets a single row.
                     For j As Integer = 0 To differences.Length - 1
-                        If differences(j) >= 16 And differences(j) <= 24 AndAlso ContainsItem(m_lv_DataDiff, diffStr(0)) = False Then
+                        If differences(j) >= 16 And differences(j) < 24 AndAlso ContainsItem(m_lv_DataDiff, diffStr(0)) = False Then
                             Dim lvitem1 As New ListViewItem(diffStr(0))
                             ' Eight bytes from offset 16 are decoded as ASCII, and bytes above 127
                             ' show as '?'.
@@ -104,28 +105,28 @@ Public Class Frm_AuditTrail
                             m_lv_DataDiff.Items.Add(lvitem1)
                         End If
 
-                        If differences(j) >= 24 And differences(j) <= 32 AndAlso ContainsItem(m_lv_DataDiff, diffStr(1)) = False Then
+                        If differences(j) >= 24 And differences(j) < 32 AndAlso ContainsItem(m_lv_DataDiff, diffStr(1)) = False Then
                             Dim lvitem1 As New ListViewItem(diffStr(1))
                             lvitem1.SubItems.Add(Encoding.ASCII.GetString(array1, &H18, &H8))
                             lvitem1.SubItems.Add(Encoding.ASCII.GetString(array2, &H18, &H8))
                             m_lv_DataDiff.Items.Add(lvitem1)
                         End If
 
-                        If differences(j) >= 32 And differences(j) <= 40 AndAlso ContainsItem(m_lv_DataDiff, diffStr(2)) = False Then
+                        If differences(j) >= 32 And differences(j) < 40 AndAlso ContainsItem(m_lv_DataDiff, diffStr(2)) = False Then
                             Dim lvitem1 As New ListViewItem(diffStr(2))
                             lvitem1.SubItems.Add(Encoding.ASCII.GetString(array1, &H20, &H8))
                             lvitem1.SubItems.Add(Encoding.ASCII.GetString(array2, &H20, &H8))
                             m_lv_DataDiff.Items.Add(lvitem1)
                         End If
 
-                        If differences(j) >= 40 And differences(j) <= 48 AndAlso ContainsItem(m_lv_DataDiff, diffStr(3)) = False Then
+                        If differences(j) >= 40 And differences(j) < 48 AndAlso ContainsItem(m_lv_DataDiff, diffStr(3)) = False Then
                             Dim lvitem1 As New ListViewItem(diffStr(3))
                             lvitem1.SubItems.Add(Encoding.ASCII.GetString(array1, &H28, &H8))
                             lvitem1.SubItems.Add(Encoding.ASCII.GetString(array2, &H28, &H8))
                             m_lv_DataDiff.Items.Add(lvitem1)
                         End If
 
-                        If differences(j) >= 48 And differences(j) <= 80 AndAlso ContainsItem(m_lv_DataDiff, diffStr(4)) = False Then
+                        If differences(j) >= 48 And differences(j) < 80 AndAlso ContainsItem(m_lv_DataDiff, diffStr(4)) = False Then
                             Dim lvitem1 As New ListViewItem(diffStr(4))
                             ' This field spans 32 bytes, offsets 48 through 79.
                             lvitem1.SubItems.Add(Encoding.ASCII.GetString(array1, &H30, &H20))
@@ -269,7 +270,7 @@ Public Class Frm_AuditTrail
                     ' Rows with fewer sub-items than columns are padded with empty quoted cells,
                     ' which keeps every line at the full column count.
                     Dim subItemText As String = If(i < item.SubItems.Count, item.SubItems(i).Text, "")
-                    rowData.Add("""" & subItemText & """")
+                    rowData.Add("""" & subItemText.Replace("""", """""") & """")
                 Next
                 stringBuilder.AppendLine(String.Join(",", rowData.ToArray()))
             Next

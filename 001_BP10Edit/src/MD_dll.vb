@@ -85,7 +85,7 @@ Module MD_dll
     End Structure
     Private Const FO_DELETE As UInteger = &H3
     Private Const FOF_ALLOWUNDO As UShort = &H40
-    Private Const FOF_NOCONFIRMATION As UShort = &H16
+    Private Const FOF_NOCONFIRMATION As UShort = &H10
     Private Const FOF_SILENT As UShort = &H4
     <System.Runtime.InteropServices.DllImport(
        "shell32.dll", CharSet:=System.Runtime.InteropServices.CharSet.Auto)>
@@ -296,11 +296,11 @@ Module MD_dll
         b2 = System.Text.Encoding.ASCII.GetBytes(str)
 
         Dim slen As Integer
-        slen = str.Length
+        slen = b2.Length
         ' Writes exactly lim_len bytes starting at b_start_pos. Longer strings are cut off and
         ' shorter ones are padded with zeros: for example, "AB" with lim_len 4 gives 41 42 00 00.
         ' b must have at least b_start_pos + lim_len elements. ASCII encoding yields one byte per
-        ' character, so slen matches the length of b2.
+        ' character, but one for a surrogate pair, so slen is the length of b2.
         For i As Integer = 0 To lim_len - 1
 
             If i < slen Then

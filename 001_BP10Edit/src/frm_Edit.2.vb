@@ -324,7 +324,7 @@ Partial Public Class frm_Edit
 
                     ' Under Mono the focused list has already moved its selection itself, without
                     ' wrapping, before this runs: the move starts from the item of the file on show.
-                    If FileListView.Focused Then currItem = If(FileListView.Items.Cast(Of ListViewItem)().FirstOrDefault(Function(i) i.Text = IO.Path.GetFileName(openFile._FilePath)), currItem)
+                    If FileListView.Focused Then currItem = If(FileListView.Items.Cast(Of ListViewItem)().FirstOrDefault(Function(i) IO.Path.GetFullPath(folderPath & "/" & i.Text) = openFile._FilePath), currItem)
 
                     currIndex = currItem.Index
 
@@ -362,7 +362,7 @@ Partial Public Class frm_Edit
 
                     currItem2 = FileListView.SelectedItems(0)
 
-                    If FileListView.Focused Then currItem2 = If(FileListView.Items.Cast(Of ListViewItem)().FirstOrDefault(Function(i) i.Text = IO.Path.GetFileName(openFile._FilePath)), currItem2)
+                    If FileListView.Focused Then currItem2 = If(FileListView.Items.Cast(Of ListViewItem)().FirstOrDefault(Function(i) IO.Path.GetFullPath(folderPath & "/" & i.Text) = openFile._FilePath), currItem2)
 
                     currIndex2 = currItem2.Index
 
@@ -389,10 +389,10 @@ Partial Public Class frm_Edit
 
             key_code_done = e.KeyCode
 
-            ' Delete goes to the recycle action when key_code_shift holds ShiftKey and otherwise
-            ' only removes the entry from the list, both through the menu items' click handlers.
+            ' Delete goes to the recycle action while Shift is held and otherwise only removes
+            ' the entry from the list, both through the menu items' click handlers.
             If e.KeyCode = Keys.Delete Then
-                If key_code_shift = Keys.ShiftKey Then
+                If e.Shift Then
                     MoveToRecycleToolStripMenuItem.PerformClick()
                 Else
                     RemoveFromListToolStripMenuItem.PerformClick()

@@ -109,8 +109,8 @@ Partial Public Class frm_Edit
         End If
         Dim fileNames() As String
         If System.IO.Directory.Exists(folderPath) Then
-            ' Subfolders are searched too, but only the bare file name goes into the list; every
-            ' load rebuilds the path as folderPath plus that name.
+            ' Subfolders are searched too; the list holds each path from folderPath on, so every
+            ' load rebuilds the path as folderPath plus that entry.
             fileNames = IO.Directory.GetFiles(folderPath, "*", IO.SearchOption.AllDirectories)
         Else
             MsgBox("It is Not Exist!")
@@ -120,7 +120,7 @@ Partial Public Class frm_Edit
         FileListView.Items.Clear()
         resultName = ""
         For Each item In fileNames
-            resultName = Path.GetFileName(item)
+            resultName = item.Substring(folderPath.Length).TrimStart("\"c, "/"c)
             ' A name is listed only when IsValidBPTERMFileName returns False, the same test on
             ' which FileHandle rejects a path.
             If Not IsValidBPTERMFileName(resultName) Then

@@ -65,9 +65,9 @@ Partial Public Class frm_Edit
                 ' others are skipped silently.
                 If Not IsValidBPTERMFileName(fullpath) Then
                     Dim clsoncefile As New FileProcessing(fullpath)
-                    ' A file that fails Analysis stops the whole export. Rows already appended
-                    ' stay in content, and the caller still offers to save them.
-                    If Not clsoncefile.Analysis() Then Exit Sub
+                    ' A file that fails Analysis, which shows its own message, is left out and
+                    ' the export goes on with the next file.
+                    If Not clsoncefile.Analysis() Then Continue For
                     clsoncefile.BpValue(clsoncefile._Sbp, clsoncefile._Mbp, clsoncefile._Dbp)
                     km_sbp = Hint(clsoncefile._Sbp)
                     ' When bpmf is 0, MBP and DBP become 0. In mean mode that keeps them out of
@@ -368,7 +368,13 @@ Partial Public Class frm_Edit
             ' 关键词匹配
             If diffStr.Contains(key) Then
                 ' Rows whose key is not in diffStr are ignored.
-                HandleMatchedRow(key, fields)
+                Try
+                    HandleMatchedRow(key, fields)
+                Catch ex As Exception When TypeOf ex Is InvalidCastException OrElse TypeOf ex Is OverflowException
+                    ' A value that is no number, or out of its range, is refused with its line;
+                    ' the other rows still apply.
+                    MsgBox("CSV file format error! Line " & (rowIndex + 1) & ": " & currentLine)
+                End Try
             End If
         Next
 
@@ -405,7 +411,7 @@ Partial Public Class frm_Edit
 
             Case MD_dll.diffStr(6)
                 ' The text is converted to a number and doubled, so "120" is stored as 240. Text
-                ' that is not numeric throws.
+                ' that is not numeric throws, and ProcessCSV refuses the row.
                 frm_Edit.openFile._Sbp = fields(2).Replace("""", "") * 2
 
             Case MD_dll.diffStr(7)
@@ -415,7 +421,8 @@ Partial Public Class frm_Edit
                 frm_Edit.openFile._Mbp = fields(2).Replace("""", "") * 2
 
             Case MD_dll.diffStr(9)
-                ' Must fit a Short, from -32768 to 32767, or the conversion throws.
+                ' Must fit a Short, from -32768 to 32767, or the conversion throws and ProcessCSV
+                ' refuses the row.
                 frm_Edit.openFile._sk0 = CShort(fields(2).Replace("""", ""))
             Case MD_dll.diffStr(10)
                 frm_Edit.openFile._sk1 = CShort(fields(2).Replace("""", ""))
@@ -425,9 +432,9 @@ Partial Public Class frm_Edit
 
     ' 按逗号分割CSV字段（跳过空字段）
     Private Shared Function SplitCSVLine(line As String) As String()
-        ' This is a plain comma split: a quoted value that contains a comma becomes several
-        ' fields, and an empty field is dropped, so the later fields shift left.
-        Return line.Split(New Char() {","c}, StringSplitOptions.RemoveEmptyEntries)
+        ' Splits at the commas outside quotes (an even number of quotes follows them), so a quoted
+        ' value may hold commas; an empty field is dropped, so the later fields shift left.
+        Return System.Text.RegularExpressions.Regex.Split(line, ",(?=(?:[^""]*""[^""]*"")*[^""]*$)").Where(Function(f) f <> "").ToArray()
 
     End Function
 
