@@ -374,8 +374,8 @@ Public Class DataCommunication
         WaitForSingleObject(m_hEvent, WAIT_TIME)
         If Uusbd_Check(m_hUsb) = 0 Then
             bResult = Uusbd_VendorRequest(m_hUsb, True, 0, bReq, value, index, slength, buf)
-            SetEvent(m_hEvent)
         End If
+        SetEvent(m_hEvent)
 
         VenderReq = bResult
     End Function
@@ -684,8 +684,8 @@ Close_Pipe:
             Catch ex As Exception
                 MsgBox(ex, 0)
             End Try
-            ' A failure stores 1 (open), 2 (check) or 3 (pipes) and moves to the next index; later
-            ' attempts, including the second pass, overwrite that code.
+            ' A failure stores 1 (open), 2 (check) or 3 (pipes), closes what it opened and moves to
+            ' the next index; later attempts, including the second pass, overwrite that code.
             If m_hUsb = INVALID_HANDLE_VALUE Then
                 m_ErrorCode = 1
                 GoTo vendorclose
@@ -735,6 +735,7 @@ Close_Pipe:
             m_ErrorCode = 100 + iDevNo + 1
             GoTo vendorend
 vendorclose:
+            Close_USB()
         Next
 
         ' 判斷是USD Sipper
@@ -771,6 +772,7 @@ vendorclose:
             m_ErrorCode = 200 + iDevNo + 1
             Exit For
 vendorclose1:
+            Close_USB()
         Next
 vendorend:
         Return m_ErrorCode

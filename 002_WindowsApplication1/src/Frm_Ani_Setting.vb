@@ -49,8 +49,8 @@ Public Class Frm_Ani_Setting
         cUsbDev.GetAnimalInfo()
 
         Dim cnt As Integer = 0
-        ' Polls every 100 ms while DoEvents keeps the UI pumping; the loop stops when cnt reaches
-        ' 16, about 1.6 seconds without a reply.
+        ' Polls every 100 ms while DoEvents keeps the UI pumping; when cnt reaches 16, about 1.6
+        ' seconds without a reply, the form closes and Load ends here.
         While True
             Application.DoEvents()
             Threading.Thread.Sleep(100)
@@ -59,7 +59,7 @@ Public Class Frm_Ani_Setting
                 Exit While
             ElseIf cnt > 15 Then
                 Me.Close()
-                Exit While
+                Return
             End If
         End While
 
@@ -183,25 +183,25 @@ Public Class Frm_Ani_Setting
 
         temp = tb_animalNo.Text
         buf = System.Text.Encoding.ASCII.GetBytes(temp)
-        ' ASCII gives one byte per character, and MaxLength keeps each text within its field
-        ' width, so the copy stays inside the field.
-        Array.Copy(buf, 0, m_AnimalBuf, 1, temp.Length)
+        ' ASCII gives one byte per character (one for a surrogate pair), and MaxLength keeps each
+        ' text within its field width, so the copy of the bytes stays inside the field.
+        Array.Copy(buf, 0, m_AnimalBuf, 1, buf.Length)
 
         temp1 = tb_studyNo.Text
         buf = System.Text.Encoding.ASCII.GetBytes(temp1)
-        Array.Copy(buf, 0, m_AnimalBuf, &H9, temp1.Length)
+        Array.Copy(buf, 0, m_AnimalBuf, &H9, buf.Length)
 
         temp2 = tb_weight.Text
         buf = System.Text.Encoding.ASCII.GetBytes(temp2)
-        Array.Copy(buf, 0, m_AnimalBuf, &H11, temp2.Length)
+        Array.Copy(buf, 0, m_AnimalBuf, &H11, buf.Length)
 
         temp3 = tb_sexage.Text
         buf = System.Text.Encoding.ASCII.GetBytes(temp3)
-        Array.Copy(buf, 0, m_AnimalBuf, &H19, temp3.Length)
+        Array.Copy(buf, 0, m_AnimalBuf, &H19, buf.Length)
 
         temp4 = tb_comment.Text
         buf = System.Text.Encoding.ASCII.GetBytes(temp4)
-        Array.Copy(buf, 0, m_AnimalBuf, 33, temp4.Length)
+        Array.Copy(buf, 0, m_AnimalBuf, 33, buf.Length)
 
         ' The record is written to the device before the folder is checked, so a failed device
         ' write leaves the settings and the form unchanged.

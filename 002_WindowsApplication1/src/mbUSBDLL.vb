@@ -290,7 +290,7 @@ Module mbUSBDLL
     Public Sub fillAdbufArray(ByVal adbf() As Short, ByVal index As Short)
     End Sub
     <DllImport("CpranaLibrary.dll", EntryPoint:="processData", CharSet:=CharSet.Auto, CallingConvention:=CallingConvention.Cdecl)> _
-    Public Sub processData(ByRef sbp As Short, ByRef mbp As Short, ByRef dbp As Short, ByRef fittingVals() As Short, ByVal size As Integer)
+    Public Sub processData(ByRef sbp As Short, ByRef mbp As Short, ByRef dbp As Short, ByVal fittingVals() As Short, ByVal size As Integer)
     End Sub
     ''' <summary>
     ''' These routines take no arguments and return nothing. Whatever they compute can only be read
