@@ -69,10 +69,10 @@ Public Class Frm_main
         Me.Activate()
 
         ' Remember whether the window is already topmost
-        Dim hasFocus As Boolean = Me.TopMost
+        Dim wasTopMost As Boolean = Me.TopMost
         ' Turning TopMost on and back off pushes the window above others even while another
         ' application holds the foreground; a form that was already topmost is left topmost.
-        If Not hasFocus Then
+        If Not wasTopMost Then
             ' If the window is not topmost, temporarily set Topmost to ensure the window is visible
             Me.TopMost = True
         End If
@@ -81,7 +81,7 @@ Public Class Frm_main
         Me.Focus()
 
         ' If Topmost was temporarily turned on before, turn it off again
-        If Not hasFocus Then
+        If Not wasTopMost Then
             Me.TopMost = False
         End If
 
@@ -122,7 +122,7 @@ Public Class Frm_main
         Next
     End Sub
 
-    Private Sub Frm_lunch_Load(sender As Object, e As EventArgs) Handles Me.Load
+    Private Sub Frm_main_Load(sender As Object, e As EventArgs) Handles Me.Load
         VCRedistFlag = True
 
         If Me.VCRedistFlag Then
@@ -140,7 +140,7 @@ Public Class Frm_main
 
     ''' <summary>
     ''' Has no Handles clause; it is reached only from tray menu item 1. The on-form button runs
-    ''' Button2_Click, which has the same body, so change both together.
+    ''' Bt_term_Click_1, which has the same body, so change both together.
     ''' </summary>
     Private Sub Bt_term_Click(sender As Object, e As EventArgs)
 
@@ -161,7 +161,7 @@ Public Class Frm_main
     End Sub
 
     ''' <summary>
-    ''' Reached only from tray menu item 2; the on-form button runs Button1_Click_1, which has the
+    ''' Reached only from tray menu item 2; the on-form button runs Bt_edit_Click_1, which has the
     ''' same body.
     ''' </summary>
     Private Sub Bt_edit_Click(sender As Object, e As EventArgs)
@@ -219,7 +219,7 @@ Public Class Frm_main
         Me.Cursor = Cursors.Default
     End Sub
 
-    Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Bt_term.Click
+    Private Sub Bt_term_Click_1(sender As Object, e As EventArgs) Handles Bt_term.Click
         Try
             Dim StartInfo As New ProcessStartInfo
             Dim P As New Process
@@ -233,7 +233,7 @@ Public Class Frm_main
         End Try
     End Sub
 
-    Private Sub Button1_Click_1(sender As Object, e As EventArgs) Handles Bt_edit.Click
+    Private Sub Bt_edit_Click_1(sender As Object, e As EventArgs) Handles Bt_edit.Click
         Try
             Dim StartInfo As New ProcessStartInfo
             Dim P As New Process
@@ -251,7 +251,7 @@ Public Class Frm_main
     ''' The Close button only hides to the tray; the real exit is the tray Exit item, which goes
     ''' through FormClosing.
     ''' </summary>
-    Private Sub Button4_Click(sender As Object, e As EventArgs) Handles Bt_close.Click
+    Private Sub Bt_close_Click_1(sender As Object, e As EventArgs) Handles Bt_close.Click
         Minimizetotray()
     End Sub
 

@@ -1,7 +1,7 @@
 Imports BPLaunch
 Imports Microsoft.Win32
 
-''' <summary>The launcher's jobs (SCOPE.md L1-L7), run on its own window.</summary>
+''' <summary>The launcher's jobs, run on its own window.</summary>
 Public Class LauncherTests
     Implements IDisposable
 
@@ -26,8 +26,8 @@ Public Class LauncherTests
     End Function
 
     <Fact>
-    Public Sub L1_TerminalButtonAndTrayItemStartTheTerminal()
-        [Call](form, "Button2_Click", form.Bt_term, EventArgs.Empty)
+    Public Sub TerminalButtonAndTrayItemStartTheTerminal()
+        [Call](form, "Bt_term_Click_1", form.Bt_term, EventArgs.Empty)
         Assert.True(Started("BPTerm10.exe"))
         Running("BPTerm10.exe").ForEach(Sub(p) p.Kill())
         form.ToolStripMenuItem1.PerformClick()
@@ -35,7 +35,7 @@ Public Class LauncherTests
     End Sub
 
     <Fact>
-    Public Sub L2_EditorButtonAndTrayItemStartTheEditor()
+    Public Sub EditorButtonAndTrayItemStartTheEditor()
         form.Bt_edit.PerformClick()
         Assert.True(Started("BP10Edit.exe"))
         Running("BP10Edit.exe").ForEach(Sub(p) p.Kill())
@@ -44,7 +44,7 @@ Public Class LauncherTests
     End Sub
 
     <Fact>
-    Public Sub L3_CloseHidesToTrayAndTheTrayIconRestores()
+    Public Sub CloseHidesToTrayAndTheTrayIconRestores()
         form.Bt_close.PerformClick()
         Assert.False(form.Visible)
         Assert.True(form.NotifyIcon1.Visible)
@@ -60,7 +60,7 @@ Public Class LauncherTests
     End Sub
 
     <Fact>
-    Public Sub L4_DraggingThePictureMovesTheWindowWithinTheScreen()
+    Public Sub DraggingThePictureMovesTheWindowWithinTheScreen()
         form.Location = New Point(100, 100)
         [Call](form, "PictureBox1_MouseDown", form.PictureBox1, New MouseEventArgs(MouseButtons.Left, 1, 50, 50, 0))
         [Call](form, "PictureBox1_MouseMove", form.PictureBox1, New MouseEventArgs(MouseButtons.Left, 0, 70, 40, 0))
@@ -74,7 +74,7 @@ Public Class LauncherTests
     End Sub
 
     <Fact>
-    Public Sub L5_TrayExitClosesAndEndsBothTools()
+    Public Sub TrayExitClosesAndEndsBothTools()
         form.Bt_edit.PerformClick()
         Assert.True(Started("BP10Edit.exe"))
         form.ToolStripMenuItem5.PerformClick()
@@ -84,7 +84,7 @@ Public Class LauncherTests
     End Sub
 
     <Fact>
-    Public Sub L6_SecondStartMessageBringsTheWindowBack()
+    Public Sub SecondStartMessageBringsTheWindowBack()
         form.Bt_close.PerformClick()
         Dim m = Message.Create(form.Handle, &H401, IntPtr.Zero, IntPtr.Zero)
         [Call](form, "WndProc", m)
@@ -93,7 +93,7 @@ Public Class LauncherTests
     End Sub
 
     <Fact>
-    Public Sub L7_SetupEntryRunsTheInstallerUnlessTheRuntimeIsRegistered()
+    Public Sub SetupEntryRunsTheInstallerUnlessTheRuntimeIsRegistered()
         Assert.False(form.Bt_setup.Visible)
         Dim installer = IO.Path.Combine(Application.StartupPath, "VC_redist.x86.exe")
         Messages.Clear()
