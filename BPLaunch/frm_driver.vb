@@ -11,7 +11,6 @@ Public Class frm_driver
             Me.LinkLabel1.Enabled = True
         End If
         Me.StartPosition = FormStartPosition.Manual
-        Dim pos As Point
     End Sub
 
     Private Sub LinkLabel1_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles LinkLabel1.LinkClicked

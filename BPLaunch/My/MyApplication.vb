@@ -25,8 +25,7 @@ Namespace My
                 ' Only a main form of type Frm_main also gets ShowAndActivateForm, after the
                 ' generic steps above.
                 If TypeOf MainForm Is Frm_main Then
-                    Dim frmMain As Frm_main = CType(MainForm, Frm_main)
-                    frmMain.ShowAndActivateForm()  ' 使用统一的方法显示和激活窗体
+                    CType(MainForm, Frm_main).ShowAndActivateForm()  ' 使用统一的方法显示和激活窗体
                 End If
             End If
         End Sub
