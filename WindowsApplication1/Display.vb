@@ -8,8 +8,8 @@ Imports System.Windows.Forms.DataVisualization.Charting
 Public Class Display
     Dim chart As Chart
 
-    Sub New(ByVal chartName As Chart)
-        chart = chartName
+    Sub New(ByVal chartControl As Chart)
+        chart = chartControl
     End Sub
 
     ''' <summary>

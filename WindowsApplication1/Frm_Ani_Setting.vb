@@ -31,7 +31,7 @@ Public Class Frm_Ani_Setting
         frmMain.ToolStrip1.Enabled = True
     End Sub
 
-    Private Sub Frm_Setting_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Frm_Ani_Setting_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         Dim loc As New Point
         ' Centres the dialog in the primary working area: with a right edge of 1920 and a width of
@@ -170,7 +170,7 @@ Public Class Frm_Ani_Setting
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         Dim number As Integer = 1
         Dim buf() As Byte
-        Dim temp As String = ""
+        Dim animalNo As String = ""
         Dim temp1 As String = ""
         Dim temp2 As String = ""
         Dim temp3 As String = ""
@@ -181,8 +181,8 @@ Public Class Frm_Ani_Setting
         Array.Clear(m_AnimalBuf, 0, &H40)
         m_AnimalBuf(0) = &H6
 
-        temp = tb_animalNo.Text
-        buf = System.Text.Encoding.ASCII.GetBytes(temp)
+        animalNo = tb_animalNo.Text
+        buf = System.Text.Encoding.ASCII.GetBytes(animalNo)
         ' ASCII gives one byte per character (one for a surrogate pair), and MaxLength keeps each
         ' text within its field width, so the copy of the bytes stays inside the field.
         Array.Copy(buf, 0, m_AnimalBuf, 1, buf.Length)
@@ -221,7 +221,7 @@ Public Class Frm_Ani_Setting
         My.Settings.SAVEPATH = saveFilePath
         My.Settings.Save()
 
-        frmMain.tss_studyNo.Text = temp
+        frmMain.tss_studyNo.Text = animalNo
         frmMain.tss_savedataPath.Text = saveFilePath
         frmMain.ToolStrip1.Enabled = True
         Close()

@@ -26,7 +26,7 @@ Module mbUSBDLL
     Public Const UU_MASK_SUBCLASS = 2
     Public Const UU_MASK_VENDOR = 4
     Public Const UU_MASK_PRODUCT = 8
-    Public ConstUU_MASK_BCDDEVICE As Integer = &H10
+    Public Const UU_MASK_BCDDEVICE As Integer = &H10
     Public Const UU_CHECK_OK = 0
     Public Const UU_CHECK_NOTOPEN = 1
     Public Const UU_CHECK_NODEVICE = 2
@@ -450,14 +450,14 @@ Module mbUSBDLL
     ''' </summary>
     Public Sub Load_Ini_File(ByVal str_path As String)
 
-        Dim path As New IniFile(str_path)
-        saveFilePath = path.ReadIniValue("OPTION", "SAVEPATH")
+        Dim ini As New IniFile(str_path)
+        saveFilePath = ini.ReadIniValue("OPTION", "SAVEPATH")
 
         If System.IO.Directory.Exists(saveFilePath) = False Then
             saveFilePath = ""
         End If
 
-        path = Nothing
+        ini = Nothing
 
     End Sub
 
@@ -467,19 +467,19 @@ Module mbUSBDLL
     ''' strings "1" and "0". Colours are stored as names such as "White", not as "#RRGGBB" text.
     ''' </summary>
     Public Sub Default_Ini_File(ByVal str_path As String)
-        Dim path As New IniFile(str_path)
+        Dim ini As New IniFile(str_path)
 
         Dim save_path As String = "C:/"
 
-        path.WriteIniValue("OPTION", "SAVEPATH", save_path)
-        path.WriteIniValue("OPTION", "BACKGROUND", "White")
-        path.WriteIniValue("OPTION", "PRESSCOLOR", "Green")
-        path.WriteIniValue("OPTION", "PRESSLINEWIDTH", 1)
-        path.WriteIniValue("OPTION", "HRCOLOR", "Blue")
-        path.WriteIniValue("OPTION", "HRLINEWIDTH", 1)
-        path.WriteIniValue("OPTION", "SAVEMODE", 0)
-        path.WriteIniValue("OPTION", "DEVTYPE", 0)
-        path = Nothing
+        ini.WriteIniValue("OPTION", "SAVEPATH", save_path)
+        ini.WriteIniValue("OPTION", "BACKGROUND", "White")
+        ini.WriteIniValue("OPTION", "PRESSCOLOR", "Green")
+        ini.WriteIniValue("OPTION", "PRESSLINEWIDTH", 1)
+        ini.WriteIniValue("OPTION", "HRCOLOR", "Blue")
+        ini.WriteIniValue("OPTION", "HRLINEWIDTH", 1)
+        ini.WriteIniValue("OPTION", "SAVEMODE", 0)
+        ini.WriteIniValue("OPTION", "DEVTYPE", 0)
+        ini = Nothing
 
     End Sub
 
@@ -488,20 +488,20 @@ Module mbUSBDLL
     ''' value would remove the key.
     ''' </summary>
     Public Sub SavePath(ByVal str_path As String)
-        Dim path As New IniFile(str_path)
+        Dim ini As New IniFile(str_path)
 
-        path.WriteIniValue("OPTION", "SAVEPATH", saveFilePath)
+        ini.WriteIniValue("OPTION", "SAVEPATH", saveFilePath)
 
-        path = Nothing
+        ini = Nothing
 
     End Sub
 
     Public Sub SaveDEVType(ByVal str_path As String)
-        Dim path As New IniFile(str_path)
+        Dim ini As New IniFile(str_path)
 
-        path.WriteIniValue("OPTION", "DEVTYPE", dev_type_flag)
+        ini.WriteIniValue("OPTION", "DEVTYPE", dev_type_flag)
 
-        path = Nothing
+        ini = Nothing
 
     End Sub
 
