@@ -412,10 +412,8 @@ Public Class DataCommunication
         ' The 7-byte reply is byte 0 (1 clears disable, anything else sets it), bytes 1-2 the
         ' setting, byte 3 state, bytes 4-5 the current value and byte 6 heatState; tTempInfo
         ' changes only when the request succeeds.
-        Dim buf As Integer
         Dim bResult As Boolean = False
         Dim tBuf(6) As Byte
-        Dim tsize As Short = 0
 
         GetCurrentTemp = False
 
@@ -423,7 +421,6 @@ Public Class DataCommunication
             Return False
         End If
 
-        buf = 0
         WaitForSingleObject(m_hEvent, WAIT_TIME)
         bResult = Uusbd_VendorRequest(m_hUsb, True, 0, VE_GET_TEMP, 0, 0, 7, tBuf)
         SetEvent(m_hEvent)
@@ -447,7 +444,6 @@ Public Class DataCommunication
         ' False, and bytes 1-2 hold the setting low byte first; the remaining bytes of the 8 sent
         ' stay 0.
         Dim bResult As Boolean
-        Dim tsize As Short
         Dim tBuf(8) As Byte
 
 
@@ -806,7 +802,6 @@ vendorend:
     End Function
     Public Sub do_test()
         Dim i As ULong
-        Dim md As ULong
         i = 0
         Do
             i = i + 1

@@ -168,13 +168,8 @@ Public Class Frm_Ani_Setting
     End Sub
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
-        Dim number As Integer = 1
         Dim buf() As Byte
         Dim animalNo As String = ""
-        Dim temp1 As String = ""
-        Dim temp2 As String = ""
-        Dim temp3 As String = ""
-        Dim temp4 As String = ""
 
         ' The whole 64-byte record is zeroed first, so unused bytes in each field are sent as zero
         ' padding. Byte 0 is then set to &H6.
@@ -187,20 +182,16 @@ Public Class Frm_Ani_Setting
         ' text within its field width, so the copy of the bytes stays inside the field.
         Array.Copy(buf, 0, m_AnimalBuf, 1, buf.Length)
 
-        temp1 = tb_studyNo.Text
-        buf = System.Text.Encoding.ASCII.GetBytes(temp1)
+        buf = System.Text.Encoding.ASCII.GetBytes(tb_studyNo.Text)
         Array.Copy(buf, 0, m_AnimalBuf, &H9, buf.Length)
 
-        temp2 = tb_weight.Text
-        buf = System.Text.Encoding.ASCII.GetBytes(temp2)
+        buf = System.Text.Encoding.ASCII.GetBytes(tb_weight.Text)
         Array.Copy(buf, 0, m_AnimalBuf, &H11, buf.Length)
 
-        temp3 = tb_sexage.Text
-        buf = System.Text.Encoding.ASCII.GetBytes(temp3)
+        buf = System.Text.Encoding.ASCII.GetBytes(tb_sexage.Text)
         Array.Copy(buf, 0, m_AnimalBuf, &H19, buf.Length)
 
-        temp4 = tb_comment.Text
-        buf = System.Text.Encoding.ASCII.GetBytes(temp4)
+        buf = System.Text.Encoding.ASCII.GetBytes(tb_comment.Text)
         Array.Copy(buf, 0, m_AnimalBuf, 33, buf.Length)
 
         ' The record is written to the device before the folder is checked, so a failed device

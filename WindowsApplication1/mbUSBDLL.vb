@@ -469,9 +469,7 @@ Module mbUSBDLL
     Public Sub Default_Ini_File(ByVal str_path As String)
         Dim ini As New IniFile(str_path)
 
-        Dim save_path As String = "C:/"
-
-        ini.WriteIniValue("OPTION", "SAVEPATH", save_path)
+        ini.WriteIniValue("OPTION", "SAVEPATH", "C:/")
         ini.WriteIniValue("OPTION", "BACKGROUND", "White")
         ini.WriteIniValue("OPTION", "PRESSCOLOR", "Green")
         ini.WriteIniValue("OPTION", "PRESSLINEWIDTH", 1)
