@@ -74,8 +74,8 @@ Public Class DataCommunication
 
     End Structure
     ''' <summary>
-    ''' Byte positions in the clock buffer, seconds first; ReadTime reads the same positions as
-    ''' literal indices and never uses the CLECK_WEEK byte.
+    ''' Byte positions in the clock buffer, seconds first; ReadTime reads the date and time at these
+    ''' positions and never uses the CLECK_WEEK byte.
     ''' </summary>
     Private Const CLECK_SEC As Integer = 0
     Private Const CLECK_MIN As Integer = 1
@@ -149,7 +149,7 @@ Public Class DataCommunication
             Return False
         End If
 
-        blnResult = WriteFile(m_hOutPipe, buf, 64, lPointer, os)
+        blnResult = WriteFile(m_hOutPipe, buf, constBUF_SIZE, lPointer, os)
 
         SendAnimalInfo = IIf(blnResult, True, False)
     End Function
@@ -172,11 +172,11 @@ Public Class DataCommunication
 
         ' Byte 0 is 8 and the ASCII text starts at byte 1; characters outside ASCII become '?',
         ' and a version longer than 64 characters makes ConstrainedCopy throw.
-        szBuf(0) = 8
+        szBuf(0) = ID_PC_VERSION
         pBuf = Encoding.ASCII.GetBytes(PCVersion)
         Array.ConstrainedCopy(pBuf, 0, szBuf, 1, pBuf.Length)
 
-        blnResult = WriteFile(m_hOutPipe, szBuf, 64, lPointer, os)
+        blnResult = WriteFile(m_hOutPipe, szBuf, constBUF_SIZE, lPointer, os)
 
         SendPCVersion = IIf(blnResult, True, False)
     End Function
@@ -206,7 +206,7 @@ Public Class DataCommunication
 
         ' VE_GET_VER goes out with zero length and no buffer only when Uusbd_Check reports 0, and
         ' the request's result is discarded.
-        If Uusbd_Check(m_hUsb) <> 0 Then
+        If Uusbd_Check(m_hUsb) <> UU_CHECK_OK Then
             Exit Sub
         End If
         Uusbd_VendorRequest(m_hUsb, False, 0, VE_GET_VER, 0, 0, 0, Nothing)
@@ -226,7 +226,7 @@ Public Class DataCommunication
         ' other non-zero value leaves bResult False, so False can also mean the device failed the
         ' check.
         Select Case Uusbd_Check(m_hUsb)
-            Case 0
+            Case UU_CHECK_OK
                 bResult = Uusbd_VendorRequest(m_hUsb, False, 0, VE_CMD, cmd, 0, 0, Nothing)
 
                 Select Case cmd
@@ -245,9 +245,9 @@ Public Class DataCommunication
                     Case Else
                         msg = ""
                 End Select
-            Case 1
+            Case UU_CHECK_NOTOPEN
                 bResult = False
-            Case 2
+            Case UU_CHECK_NODEVICE
                 bResult = False
         End Select
 
@@ -292,7 +292,7 @@ Public Class DataCommunication
         WaitForSingleObject(m_hEvent, WAIT_TIME)
         ' The request goes out only when Uusbd_Check reports 0, but SetEvent runs either way, so
         ' the event is released on both paths.
-        If Uusbd_Check(m_hUsb) = 0 Then
+        If Uusbd_Check(m_hUsb) = UU_CHECK_OK Then
             blnResult = Uusbd_VendorRequest(m_hUsb, False, 0, VE_TRANS_MENU, 0, 0, 8, mbuf)
         End If
         SetEvent(m_hEvent)
@@ -310,7 +310,7 @@ Public Class DataCommunication
             Exit Sub
         End If
 
-        If Uusbd_Check(m_hUsb) <> 0 Then
+        If Uusbd_Check(m_hUsb) <> UU_CHECK_OK Then
             Exit Sub
         End If
 
@@ -341,7 +341,7 @@ Public Class DataCommunication
             Exit Sub
         End If
 
-        If Uusbd_Check(m_hUsb) <> 0 Then
+        If Uusbd_Check(m_hUsb) <> UU_CHECK_OK Then
             Exit Sub
         End If
 
@@ -372,7 +372,7 @@ Public Class DataCommunication
         Dim bResult As Boolean = False
 
         WaitForSingleObject(m_hEvent, WAIT_TIME)
-        If Uusbd_Check(m_hUsb) = 0 Then
+        If Uusbd_Check(m_hUsb) = UU_CHECK_OK Then
             bResult = Uusbd_VendorRequest(m_hUsb, True, 0, bReq, value, index, slength, buf)
         End If
         SetEvent(m_hEvent)
@@ -392,7 +392,7 @@ Public Class DataCommunication
         End If
 
         WaitForSingleObject(m_hEvent, WAIT_TIME)
-        If Uusbd_Check(m_hUsb) = 0 Then
+        If Uusbd_Check(m_hUsb) = UU_CHECK_OK Then
             Uusbd_VendorRequest(m_hUsb, True, 0, VE_GET_STATE, 0, 0, 1, sbuff)
         End If
         SetEvent(m_hEvent)
@@ -483,12 +483,12 @@ Public Class DataCommunication
 
         ' Each byte is BCD, with the high nibble as tens and the low nibble as units, so &H59
         ' becomes 5*10+9 = 59; the year byte gets 2000 added.
-        strVal = strVal & (CInt(rtcBuf(6) >> 4) * 10 + (rtcBuf(6) And &HF) + 2000) & "/"
-        strVal = strVal & (CInt(rtcBuf(5) >> 4) * 10 + (rtcBuf(5) And &HF)) & "/"
-        strVal = strVal & (CInt(rtcBuf(4) >> 4) * 10 + (rtcBuf(4) And &HF)) & " "
-        strVal = strVal & (CInt(rtcBuf(2) >> 4) * 10 + (rtcBuf(2) And &HF)) & ":"
-        strVal = strVal & (CInt(rtcBuf(1) >> 4) * 10 + (rtcBuf(1) And &HF)) & ":"
-        strVal = strVal & (CInt(rtcBuf(0) >> 4) * 10 + (rtcBuf(0) And &HF))
+        strVal = strVal & (CInt(rtcBuf(CLECK_YEAR) >> 4) * 10 + (rtcBuf(CLECK_YEAR) And &HF) + 2000) & "/"
+        strVal = strVal & (CInt(rtcBuf(CLECK_MONTH) >> 4) * 10 + (rtcBuf(CLECK_MONTH) And &HF)) & "/"
+        strVal = strVal & (CInt(rtcBuf(CLECK_DAY) >> 4) * 10 + (rtcBuf(CLECK_DAY) And &HF)) & " "
+        strVal = strVal & (CInt(rtcBuf(CLECK_HOUR) >> 4) * 10 + (rtcBuf(CLECK_HOUR) And &HF)) & ":"
+        strVal = strVal & (CInt(rtcBuf(CLECK_MIN) >> 4) * 10 + (rtcBuf(CLECK_MIN) And &HF)) & ":"
+        strVal = strVal & (CInt(rtcBuf(CLECK_SEC) >> 4) * 10 + (rtcBuf(CLECK_SEC) And &HF))
 
         Dim dt As DateTime
         ' TryParse's result is ignored and parsing follows the current culture; on failure dt
@@ -676,7 +676,7 @@ Close_Pipe:
             k = CUShort(iDevNo + &H100S)
             Try
                 ' 使用 Uusd_Open_mask
-                m_hUsb = Uusbd_Open_mask(8UI, 0, 0, &H1A7A, k, &H10)
+                m_hUsb = Uusbd_Open_mask(UU_MASK_PRODUCT, 0, 0, &H1A7A, k, &H10)
             Catch ex As Exception
                 MsgBox(ex, 0)
             End Try
@@ -687,7 +687,7 @@ Close_Pipe:
                 GoTo vendorclose
             End If
 
-            If Uusbd_Check(m_hUsb) <> 0 Then
+            If Uusbd_Check(m_hUsb) <> UU_CHECK_OK Then
                 m_ErrorCode = 2
                 GoTo vendorclose
             End If
@@ -740,14 +740,14 @@ vendorclose:
             ' type 1; it has no Try blocks, so driver exceptions reach the caller.
             System.Threading.Thread.Sleep(100)
             Dim k As UShort = CInt(iDevNo + &H110S)
-            m_hUsb = Uusbd_Open_mask(8UI, 0, 0, &H1A7A, k, &H10)
+            m_hUsb = Uusbd_Open_mask(UU_MASK_PRODUCT, 0, 0, &H1A7A, k, &H10)
 
             If m_hUsb = INVALID_HANDLE_VALUE Then
                 m_ErrorCode = 1
                 GoTo vendorclose1
             End If
 
-            If Uusbd_Check(m_hUsb) <> 0 Then
+            If Uusbd_Check(m_hUsb) <> UU_CHECK_OK Then
                 m_ErrorCode = 2
                 GoTo vendorclose1
             End If

@@ -173,8 +173,8 @@ Public Class Frm_Ani_Setting
 
         ' The whole 64-byte record is zeroed first, so unused bytes in each field are sent as zero
         ' padding. Byte 0 is then set to &H6.
-        Array.Clear(m_AnimalBuf, 0, &H40)
-        m_AnimalBuf(0) = &H6
+        Array.Clear(m_AnimalBuf, 0, constBUF_SIZE)
+        m_AnimalBuf(0) = ANIMAL_BLOCK
 
         animalNo = tb_animalNo.Text
         buf = System.Text.Encoding.ASCII.GetBytes(animalNo)
