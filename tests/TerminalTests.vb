@@ -4,7 +4,7 @@ Imports System.Text
 Imports WindowsApplication1
 
 ''' <summary>
-''' The terminal's jobs (SCOPE.md T1-T8), run through its main window and dialogs on the device
+''' The terminal's jobs, run through its main window and dialogs on the device
 ''' stand-in. BPDEV_FAST=1 makes the device send a measurement at once.
 ''' </summary>
 Public Class TerminalTests
@@ -56,7 +56,7 @@ Public Class TerminalTests
     End Function
 
     <Fact>
-    Public Sub T1_StartWritesOrReadsOptionsConnectsAndSendsThePCVersion()
+    Public Sub StartWritesOrReadsOptionsConnectsAndSendsThePCVersion()
         Open()
         Dim ini As New IniFile(gStr_IniPath)
         Assert.Equal("Green", ini.ReadIniValue("OPTION", "PRESSCOLOR"))
@@ -82,7 +82,7 @@ Public Class TerminalTests
     End Sub
 
     <Fact>
-    Public Sub T1_T4_SipperConnectsAsTypeOneAndItsMenuShowsTheSpeed()
+    Public Sub SipperConnectsAsTypeOneAndItsMenuShowsTheSpeed()
         Environment.SetEnvironmentVariable("BPDEV_TYPE", "1")
         Open()
         Assert.Equal(CByte(1), dev_type_flag)
@@ -101,7 +101,7 @@ Public Class TerminalTests
     End Sub
 
     <Fact>
-    Public Sub T2_T3_StartShowsTheMeasurementLiveAndStopEndsIt()
+    Public Sub StartShowsTheMeasurementLiveAndStopEndsIt()
         Environment.SetEnvironmentVariable("BPDEV_FAST", Nothing)
         Open()
         main.tsb_start.PerformClick()
@@ -126,7 +126,7 @@ Public Class TerminalTests
     End Sub
 
     <Fact>
-    Public Sub T4_MenuDialogShowsTheDeviceMenuAndOKSendsTheEditedOne()
+    Public Sub MenuDialogShowsTheDeviceMenuAndOKSendsTheEditedOne()
         Open()
         Dim device(11) As Byte
         cUsbDev.GetMenuSetting(device)
@@ -154,7 +154,7 @@ Public Class TerminalTests
     End Sub
 
     <Fact>
-    Public Sub T5_AnimalDialogFillsInFromTheDeviceSendsTheEditAndSyncsTheClock()
+    Public Sub AnimalDialogFillsInFromTheDeviceSendsTheEditAndSyncsTheClock()
         Open()
         Dim animal(63) As Byte
         animal(0) = ANIMAL_BLOCK
@@ -191,7 +191,7 @@ Public Class TerminalTests
     End Sub
 
     <Fact>
-    Public Sub T7_MeasurementGivesItsResultLineAndARecordingThatTheEditorReadsBack()
+    Public Sub MeasurementGivesItsResultLineAndARecordingThatTheEditorReadsBack()
         Open()
         saveFilePath = dir
         Array.Clear(m_AnimalBuf, 0, 64)
@@ -225,7 +225,7 @@ Public Class TerminalTests
     End Sub
 
     <Fact>
-    Public Sub T6_TwoStageScheduleAtOneMinuteIsSavedImportedRunAndEnds()
+    Public Sub TwoStageScheduleAtOneMinuteIsSavedImportedRunAndEnds()
         Open()
         Dialog(Of Frm_timeMode)(main.tsb_timeMode, Sub(f)
                                                       f.cb_interval.SelectedIndex = 0
@@ -356,7 +356,7 @@ Public Class TerminalTests
     End Sub
 
     <Fact>
-    Public Sub T8_ClosingEndsTheReadingAndReleasesTheDevice()
+    Public Sub ClosingEndsTheReadingAndReleasesTheDevice()
         Open()
         Dim usb = cUsbDev.m_hUsb
         Assert.True(Td.IsAlive)
