@@ -483,12 +483,12 @@ Public Class DataCommunication
 
         ' Each byte is BCD, with the high nibble as tens and the low nibble as units, so &H59
         ' becomes 5*10+9 = 59; the year byte gets 2000 added.
-        strVal = strVal & (CInt(rtcBuf(CLECK_YEAR) >> 4) * 10 + (rtcBuf(CLECK_YEAR) And &HF) + 2000) & "/"
-        strVal = strVal & (CInt(rtcBuf(CLECK_MONTH) >> 4) * 10 + (rtcBuf(CLECK_MONTH) And &HF)) & "/"
-        strVal = strVal & (CInt(rtcBuf(CLECK_DAY) >> 4) * 10 + (rtcBuf(CLECK_DAY) And &HF)) & " "
-        strVal = strVal & (CInt(rtcBuf(CLECK_HOUR) >> 4) * 10 + (rtcBuf(CLECK_HOUR) And &HF)) & ":"
-        strVal = strVal & (CInt(rtcBuf(CLECK_MIN) >> 4) * 10 + (rtcBuf(CLECK_MIN) And &HF)) & ":"
-        strVal = strVal & (CInt(rtcBuf(CLECK_SEC) >> 4) * 10 + (rtcBuf(CLECK_SEC) And &HF))
+        strVal = strVal & (CInt(rtcBuf(CLECK_YEAR) >> 4) * 10 + (rtcBuf(CLECK_YEAR) And MASK) + 2000) & "/"
+        strVal = strVal & (CInt(rtcBuf(CLECK_MONTH) >> 4) * 10 + (rtcBuf(CLECK_MONTH) And MASK)) & "/"
+        strVal = strVal & (CInt(rtcBuf(CLECK_DAY) >> 4) * 10 + (rtcBuf(CLECK_DAY) And MASK)) & " "
+        strVal = strVal & (CInt(rtcBuf(CLECK_HOUR) >> 4) * 10 + (rtcBuf(CLECK_HOUR) And MASK)) & ":"
+        strVal = strVal & (CInt(rtcBuf(CLECK_MIN) >> 4) * 10 + (rtcBuf(CLECK_MIN) And MASK)) & ":"
+        strVal = strVal & (CInt(rtcBuf(CLECK_SEC) >> 4) * 10 + (rtcBuf(CLECK_SEC) And MASK))
 
         Dim dt As DateTime
         ' TryParse's result is ignored and parsing follows the current culture; on failure dt
