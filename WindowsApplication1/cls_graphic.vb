@@ -74,7 +74,7 @@ Public Class cls_graphic
     ''' <summary>
     ''' Enum arguments such as eMode reach the native side as their underlying Integer values.
     ''' </summary>
-    Public Enum emAxisAutoModes
+    Public Enum emLayoutMode
         layout_single = 0
         layout_horz = 1
     End Enum
@@ -82,7 +82,7 @@ Public Class cls_graphic
     ''' The members after NotAutomatic count up implicitly, so FullAutomatic is 1 and
     ''' ScreenAutomatic is 2. This is the value sftw_setAutoYMode receives.
     ''' </summary>
-    Public Enum emLayoutMode
+    Public Enum emAxisAutoModes
         NotAutomatic = 0
         FullAutomatic
         ScreenAutomatic
@@ -125,7 +125,7 @@ Public Class cls_graphic
     Public Shared Sub sftw_setCenterYFixed(nGraphId As Integer, nCHId As Integer, Y As Double)
     End Sub
     <DllImport("sftwave.dll", EntryPoint:="sftw_setAutoYMode", CallingConvention:=CallingConvention.Cdecl)> _
-    Public Shared Sub sftw_setAutoYMode(nGraphId As Integer, nCHId As Integer, eMode As emLayoutMode)
+    Public Shared Sub sftw_setAutoYMode(nGraphId As Integer, nCHId As Integer, eMode As emAxisAutoModes)
     End Sub
     <DllImport("sftwave.dll", EntryPoint:="sftw_resetYMinMax", CallingConvention:=CallingConvention.Cdecl)> _
     Public Shared Sub sftw_resetYMinMax(nGraphId As Integer, nCHId As Integer)
