@@ -16,7 +16,7 @@ Public Class Frm_Ani_Setting
         End If
     End Sub
 
-    Private Sub Frm_Setting_Load(sender As Object, e As System.EventArgs) Handles Me.Load
+    Private Sub Frm_Ani_Setting_Load(sender As Object, e As System.EventArgs) Handles Me.Load
         Dim pt As Point
         StartPosition = FormStartPosition.Manual
         pt = New Point()
@@ -101,7 +101,7 @@ Public Class Frm_Ani_Setting
 
     End Sub
 
-    Private Sub Button1_Click(sender As System.Object, e As System.EventArgs) Handles bt_Save.Click
+    Private Sub bt_Save_Click(sender As System.Object, e As System.EventArgs) Handles bt_Save.Click
         Dim byteStr As Byte()
 
         byteStr = New Byte(32) {}
@@ -142,7 +142,7 @@ Public Class Frm_Ani_Setting
 
     End Sub
 
-    Private Sub Button2_Click(sender As System.Object, e As System.EventArgs) Handles bt_cancel.Click
+    Private Sub bt_cancel_Click(sender As System.Object, e As System.EventArgs) Handles bt_cancel.Click
         Me.Close()
 
     End Sub

@@ -213,7 +213,7 @@ Partial Public Class frm_Edit
     ''' through the file list, and the digit and letter keys start marker moves or click toolbar and
     ''' menu items.
     ''' </summary>
-    Private Sub Form1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
+    Private Sub frm_Edit_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
 
         Dim tmpItem As ListViewItem
         Dim currItem As ListViewItem
@@ -523,7 +523,7 @@ Partial Public Class frm_Edit
     ''' <summary>
     ''' Sets up the charts and centres the window on the primary screen's working area.
     ''' </summary>
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frm_Edit_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         tss_version.Text = "Version : " & MD_dll.Version
 
@@ -606,7 +606,7 @@ Partial Public Class frm_Edit
     ''' Writes the edited data back over the file it was loaded from; nothing happens when no file
     ''' is open or when its path is empty.
     ''' </summary>
-    Private Sub ToolStripButton2_Click(sender As Object, e As System.EventArgs) Handles Save_ToolStripButton2.Click
+    Private Sub Save_ToolStripButton2_Click(sender As Object, e As System.EventArgs) Handles Save_ToolStripButton2.Click
 
         If IsNothing(openFile) Then Return
 

@@ -220,7 +220,7 @@ Partial Public Class frm_Edit
         Clear()
     End Sub
 
-    Private Sub ToToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles MoveToRecycleToolStripMenuItem.Click
+    Private Sub MoveToRecycleToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles MoveToRecycleToolStripMenuItem.Click
         Dim FileName As String = ""
         Dim msg As String
         Dim m_Item As ListViewItem
@@ -250,7 +250,7 @@ Partial Public Class frm_Edit
         End If
     End Sub
 
-    Private Sub FromListToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles RemoveFromListToolStripMenuItem.Click
+    Private Sub RemoveFromListToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles RemoveFromListToolStripMenuItem.Click
         Dim m_Item As ListViewItem
         Dim FileName As String = ""
         For Each m_Item In FileListView.SelectedItems

@@ -252,7 +252,7 @@ Partial Public Class frm_Edit
     ''' The menu items reuse the toolbar buttons' Click handlers through PerformClick, so each
     ''' action has a single implementation behind both the menu and the toolbar.
     ''' </summary>
-    Private Sub AToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles AnaToolStripMenuItem.Click
+    Private Sub AnaToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles AnaToolStripMenuItem.Click
         AnA_ToolStripButton5.PerformClick()
     End Sub
 

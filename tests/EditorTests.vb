@@ -128,7 +128,7 @@ Public Class EditorTests
 
     Private Sub Key(ParamArray keys As Keys())
         For Each k In keys
-            [Call](f, "Form1_KeyDown", f, New KeyEventArgs(k))
+            [Call](f, "frm_Edit_KeyDown", f, New KeyEventArgs(k))
         Next
     End Sub
 
