@@ -60,7 +60,7 @@ Public Class ChartControl
         Next
     End Sub
 
-    Public Shared Sub SetFileName(fileProcessingInstance As FileProcessing)
+    Public Shared Sub SetFileProcessingInstance(fileProcessingInstance As FileProcessing)
         _fileProcessingInstance = fileProcessingInstance
     End Sub
 
@@ -72,7 +72,7 @@ Public Class ChartControl
     Public Sub FillChart(fileProcessingInstance As FileProcessing, ByRef flag As Boolean, flag1 As Boolean)
 
 
-        SetFileName(fileProcessingInstance)
+        SetFileProcessingInstance(fileProcessingInstance)
         Dim countOfcount As Integer
         ' One _chart2 series is made per M_RADD entry, so each marker index has its own line
         ' series.
@@ -135,7 +135,8 @@ Public Class ChartControl
 
     ''' <summary>
     ''' Appends points rather than replacing them, so call RemoveFitLine first to avoid drawing the
-    ''' curve twice. It needs FillChart or SetFileName to have stored a recording beforehand.
+    ''' curve twice. It needs FillChart or SetFileProcessingInstance to have stored a recording
+    ''' beforehand.
     ''' </summary>
     Public Sub FillFitLine()
 
@@ -200,7 +201,7 @@ Public Class ChartControl
     ''' Redraws the named Sk line at a new sample position. It uses the same -100 to 50 span as
     ''' FillChart, so the moved line matches the original.
     ''' </summary>
-    Public Sub RemoveSkLine(skId As Byte, newSK As Int16)
+    Public Sub MoveSkLine(skId As Byte, newSK As Int16)
         Dim lineName As String
         lineName = "Sk" & skId
         _chart1.Series(lineName).Points.Clear()

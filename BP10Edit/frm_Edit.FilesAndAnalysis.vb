@@ -46,11 +46,11 @@ Partial Public Class frm_Edit
     ''' Sets the text colour, not the background, of the four result labels: Black after loading
     ''' from file, Blue after a re-analysis, and Red once sk01_review moves a marker.
     ''' </summary>
-    Private Sub SetResultBackground(ByVal Bcolor As Color)
-        lb_dbp.ForeColor = Bcolor
-        lb_mdp.ForeColor = Bcolor
-        lb_sbp.ForeColor = Bcolor
-        lb_hr.ForeColor = Bcolor
+    Private Sub SetResultColor(ByVal textColor As Color)
+        lb_dbp.ForeColor = textColor
+        lb_mdp.ForeColor = textColor
+        lb_sbp.ForeColor = textColor
+        lb_hr.ForeColor = textColor
     End Sub
     Private Sub SaveADToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles SaveADToolStripMenuItem.Click
         If IsNothing(openFile) Then Return
@@ -121,9 +121,9 @@ Partial Public Class frm_Edit
         resultName = ""
         For Each item In fileNames
             resultName = item.Substring(folderPath.Length).TrimStart("\"c, "/"c)
-            ' A name is listed only when IsValidBPTERMFileName returns False, the same test on
+            ' A name is listed only when IsInvalidBPTERMFileName returns False, the same test on
             ' which FileHandle rejects a path.
-            If Not IsValidBPTERMFileName(resultName) Then
+            If Not IsInvalidBPTERMFileName(resultName) Then
                 FileListView.Items.Add(resultName)
             End If
         Next
@@ -172,7 +172,7 @@ Partial Public Class frm_Edit
         Dim err As Short
         fPath = ""
         fPath = IO.Path.GetFullPath(fileName)
-        If IsValidBPTERMFileName(fPath) Then
+        If IsInvalidBPTERMFileName(fPath) Then
             MsgBox("InValid File!")
             Return False
         Else
@@ -181,7 +181,7 @@ Partial Public Class frm_Edit
             ' object; the list click handler then blanks its path.
             openFile = New FileProcessing(fPath)
             chartControl.SetBackground(Color.White)
-            SetResultBackground(Color.Black)
+            SetResultColor(Color.Black)
             analysisFlag = False
             skMove = 0
             reflesh = False
@@ -420,7 +420,7 @@ Partial Public Class frm_Edit
         If openFile._FilePath = "" Then Return
 
         chartControl.SetBackground(MD_dll.backgroundColor)
-        SetResultBackground(Color.Blue)
+        SetResultColor(Color.Blue)
         analysisFlag = True
         ReSetFittingVal(openFile.FittingArray)
         MD_dll.fillBcAndsmt(openFile.SenseID, openFile.SMT)
@@ -473,7 +473,7 @@ Partial Public Class frm_Edit
             lb_dbp.Visible = True
             lb_mbp_unit.Visible = True
             lb_dbp_unit.Visible = True
-            chartControl.RemoveSkLine(1, openFile._sk1)
+            chartControl.MoveSkLine(1, openFile._sk1)
             mdbShowFlag = True
 
         End If
@@ -488,7 +488,7 @@ Partial Public Class frm_Edit
     Private Sub AnA_ToolStripButton5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AnA_ToolStripButton5.Click
         If IsNothing(openFile) Then Return
         If openFile._FilePath = "" Then Return
-        SetResultBackground(Color.Blue)
+        SetResultColor(Color.Blue)
         openFile.bpmf = 1
         Do_Ana()
     End Sub
@@ -599,7 +599,7 @@ Partial Public Class frm_Edit
         If IsNothing(openFile) Then Return
         If openFile._FilePath = "" Then Return
 
-        SetResultBackground(Color.Blue)
+        SetResultColor(Color.Blue)
         openFile.bpmf = 0
         Do_Ana()
     End Sub

@@ -159,7 +159,7 @@ Partial Public Class frm_Edit
                     ' folder of the first name serves for every list entry.
                     folderPath = IO.Path.GetDirectoryName(OpenFileDialog1.FileNames(0))
 
-                    If IsValidBPTERMFileName(OpenFileDialog1.FileNames(0)) Then
+                    If IsInvalidBPTERMFileName(OpenFileDialog1.FileNames(0)) Then
                         MsgBox("InValid File!")
                     Else
                         FileHandle(OpenFileDialog1.FileNames(0))
@@ -259,7 +259,7 @@ Partial Public Class frm_Edit
 
                     chartControl.RemoveVerticalLine()
 
-                    chartControl.RemoveSkLine(0, currentX / openFile.m_sanpling_interval)
+                    chartControl.MoveSkLine(0, currentX / openFile.m_sanpling_interval)
 
                     ' Flooring the millisecond position and dividing by the interval turns it back
                     ' into a sample index, e.g. 240 ms at 2 ms per sample gives index 120.
@@ -275,7 +275,7 @@ Partial Public Class frm_Edit
                 End If
                 If skMove = 2 And mdbShowFlag = True Then
                     chartControl.RemoveVerticalLine()
-                    chartControl.RemoveSkLine(1, currentX / openFile.m_sanpling_interval)
+                    chartControl.MoveSkLine(1, currentX / openFile.m_sanpling_interval)
                     openFile._sk1 = Math.Floor(currentX) / openFile.m_sanpling_interval
                     If analysisFlag = True Then
                         lb_mdp.ForeColor = Color.Blue
@@ -561,7 +561,7 @@ Partial Public Class frm_Edit
     ''' Returns False for every name, so the multi-selection branch of the open handler always loads
     ''' the first file.
     ''' </summary>
-    Private Function IsValidBPTERMFileName(fileName As String) As Boolean
+    Private Function IsInvalidBPTERMFileName(fileName As String) As Boolean
 
         Return False
 
@@ -678,7 +678,7 @@ Partial Public Class frm_Edit
         ' (blue or black). The caller resets skMove and recomputes the values.
         chartControl.RemoveVerticalLine()
 
-        chartControl.RemoveSkLine(0, currentX / openFile.m_sanpling_interval)
+        chartControl.MoveSkLine(0, currentX / openFile.m_sanpling_interval)
 
         openFile._sk0 = Math.Floor(currentX) / openFile.m_sanpling_interval
 
@@ -699,7 +699,7 @@ Partial Public Class frm_Edit
         ' according to analysisFlag.
         chartControl.RemoveVerticalLine()
 
-        chartControl.RemoveSkLine(1, currentX / openFile.m_sanpling_interval)
+        chartControl.MoveSkLine(1, currentX / openFile.m_sanpling_interval)
 
         openFile._sk1 = Math.Floor(currentX) / openFile.m_sanpling_interval
 

@@ -22,9 +22,8 @@ Partial Public Class frm_Edit
     ''' every file that shares that number.
     ''' </summary>
     Sub save_exportfile(opt_mean As Boolean)
-        ' Per-animal tables keyed by AID. Each sum table is paired with a count table, and m_ID
-        ' holds the MBP sums despite its name.
-        Dim m_ID As New Hashtable
+        ' Per-animal tables keyed by AID. Each sum table is paired with a count table.
+        Dim m_MBP As New Hashtable
         Dim m_SBP As New Hashtable
         Dim m_DBP As New Hashtable
         Dim m_HRT As New Hashtable
@@ -61,9 +60,9 @@ Partial Public Class frm_Edit
             content.Append("FileName,DATE,TIME,ANIMAL NO,EX NO,WEIGHT,SEX/AGE,COMMENT,SAMPLING,HR,SBP,MBP,DBP" & vbCrLf)
             For fileinx = 0 To fcnt - 1
                 fullpath = folderPath & "\" & Me.FileListView.SelectedItems(fileinx).Text
-                ' Only files for which IsValidBPTERMFileName returns False are exported; the
+                ' Only files for which IsInvalidBPTERMFileName returns False are exported; the
                 ' others are skipped silently.
-                If Not IsValidBPTERMFileName(fullpath) Then
+                If Not IsInvalidBPTERMFileName(fullpath) Then
                     Dim clsoncefile As New FileProcessing(fullpath)
                     ' A file that fails Analysis, which shows its own message, is left out and
                     ' the export goes on with the next file.
@@ -85,8 +84,8 @@ Partial Public Class frm_Edit
                         m_DBP.Add(AID, 0)
                         m_SDBPCNT.Add(AID, 0)
                     End If
-                    If Not m_ID.ContainsKey(AID) Then
-                        m_ID.Add(AID, 0)
+                    If Not m_MBP.ContainsKey(AID) Then
+                        m_MBP.Add(AID, 0)
                         m_SMBPCNT.Add(AID, 0)
                     End If
                     If Not m_SBP.ContainsKey(AID) Then
@@ -124,9 +123,9 @@ Partial Public Class frm_Edit
                             m_SSBPCNT(AID) += 1
                         End If
                         If km_mbp > 0 Then
-                            tmp_m = m_ID(AID)
+                            tmp_m = m_MBP(AID)
                             tmp_m = tmp_m + km_mbp
-                            m_ID(AID) = tmp_m
+                            m_MBP(AID) = tmp_m
                             m_SMBPCNT(AID) += 1
                         End If
                         If km_dbp > 0 Then
@@ -152,7 +151,7 @@ Partial Public Class frm_Edit
                     ' A count of 0 yields 0 instead of dividing. Continuing the example, 250 / 2
                     ' gives 125.
                     tmp_s = IIf(m_SSBPCNT(skey) = 0, 0, m_SBP(skey) / m_SSBPCNT(skey))
-                    tmp_m = IIf(m_SMBPCNT(skey) = 0, 0, m_ID(skey) / m_SMBPCNT(skey))
+                    tmp_m = IIf(m_SMBPCNT(skey) = 0, 0, m_MBP(skey) / m_SMBPCNT(skey))
                     tmp_d = IIf(m_SDBPCNT(skey) = 0, 0, m_DBP(skey) / m_SDBPCNT(skey))
                     tmp_h = IIf(m_HRTCNT(skey) = 0, 0, m_HRT(skey) / m_HRTCNT(skey))
                     ' Averages are rounded to one decimal, so 121.666 becomes 121.7.
@@ -311,11 +310,11 @@ Partial Public Class frm_Edit
             Results_View()
             lb_mes.Text = M_S()
             chartControl.RemoveVerticalLine()
-            chartControl.RemoveSkLine(0, openFile._sk0)
+            chartControl.MoveSkLine(0, openFile._sk0)
             ' The second sk line is kept at its new position only when bpmf is nonzero; otherwise
             ' it is removed without a position.
             If openFile.bpmf <> 0 Then
-                chartControl.RemoveSkLine(1, openFile._sk1)
+                chartControl.MoveSkLine(1, openFile._sk1)
             Else
                 chartControl.RemoveSkLine(1)
             End If

@@ -98,10 +98,10 @@ Partial Public Class frm_Edit
             End If
             ' Chart2 is printed as a 105-tall strip directly under the rule at y 180. Chart1 fills
             ' the rest of the frame, from y 285 down to 765.
-            Dim chart1_rec As Rectangle = New Rectangle(85, 181, 1000, 105)
-            Dim chart1r_rec As Rectangle = New Rectangle(85, 285, 1000, 480)
-            Chart2.Printing.PrintPaint(e.Graphics, chart1_rec)
-            Chart1.Printing.PrintPaint(e.Graphics, chart1r_rec)
+            Dim chart2_rec As Rectangle = New Rectangle(85, 181, 1000, 105)
+            Dim chart1_rec As Rectangle = New Rectangle(85, 285, 1000, 480)
+            Chart2.Printing.PrintPaint(e.Graphics, chart2_rec)
+            Chart1.Printing.PrintPaint(e.Graphics, chart1_rec)
 
         Else
             ' Recomputed on every page, so the page count always equals the current selection
@@ -163,10 +163,10 @@ Partial Public Class frm_Edit
             End If
             ' In this mode Chart2 gets a 30-tall strip at y 230, which differs from the
             ' single-page layout. Chart1 uses the same area in both modes.
-            Dim chart1_rec As Rectangle = New Rectangle(85, 230, 1000, 30)
-            Dim chart1r_rec As Rectangle = New Rectangle(85, 285, 1000, 480)
-            Chart2.Printing.PrintPaint(e.Graphics, chart1_rec)
-            Chart1.Printing.PrintPaint(e.Graphics, chart1r_rec)
+            Dim chart2_rec As Rectangle = New Rectangle(85, 230, 1000, 30)
+            Dim chart1_rec As Rectangle = New Rectangle(85, 285, 1000, 480)
+            Chart2.Printing.PrintPaint(e.Graphics, chart2_rec)
+            Chart1.Printing.PrintPaint(e.Graphics, chart1_rec)
             ' Paging works like this: with 3 files selected, pages render at pageNum 0, 1 and 2.
             ' After the third, pageNum becomes 3, which is not below 3, so HasMorePages is False
             ' and pageNum returns to 0.
