@@ -223,19 +223,17 @@ Partial Public Class frm_Edit
         Dim FileName As String = ""
         Dim msg As String
         Dim m_Item As ListViewItem
-        Dim cmd As MsgBoxStyle
+        Dim cmd As MsgBoxResult
         For Each m_Item In FileListView.SelectedItems
             FileName = folderPath & "\" & m_Item.Text
             msg = m_Item.Text & " will be moved to the Recycle Bin."
             ' The user is asked once per file, and Cancel stops the remaining files.
             cmd = MsgBox(msg, MsgBoxStyle.YesNoCancel)
-            ' AbortRetryIgnore has the value 2, which equals the Cancel result of the YesNoCancel
-            ' box.
-            If cmd = MsgBoxStyle.AbortRetryIgnore Then
+            If cmd = MsgBoxResult.Cancel Then
                 Exit Sub
             End If
-            ' 2 + 4 = 6, which equals the Yes result. No leaves the file in place and moves on.
-            If cmd = MsgBoxStyle.AbortRetryIgnore + MsgBoxStyle.YesNo Then
+            ' No leaves the file in place and moves on.
+            If cmd = MsgBoxResult.Yes Then
                 FileListView.Items.Remove(m_Item)
                 DeleteFileToRecycleBin(FileName)
             End If
