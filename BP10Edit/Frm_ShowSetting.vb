@@ -95,11 +95,11 @@ Public Class Frm_ShowSetting
     Private Sub Button3_Click(sender As Object, e As EventArgs) Handles Button3.Click  '預設按鈕
         ' Each Color.Name gives text such as "Black" that matches an item in the drop-down list,
         ' so the default is selected there.
-        cb_press_color.Text = Color.Black.Name.ToString()
-        cb_single_color.Text = Color.Blue.Name.ToString()
-        cb_fitline_color.Text = Color.Blue.Name.ToString()
-        cb_sk0_color.Text = Color.Red.Name.ToString()
-        cb_sk1_color.Text = Color.Purple.Name.ToString()
+        cb_press_color.Text = Color.Black.Name
+        cb_single_color.Text = Color.Blue.Name
+        cb_fitline_color.Text = Color.Blue.Name
+        cb_sk0_color.Text = Color.Red.Name
+        cb_sk1_color.Text = Color.Purple.Name
         cb_press_width.Text = CStr(1)
         cb_single_width.Text = CStr(1)
         cb_fitLine_width.Text = CStr(1)

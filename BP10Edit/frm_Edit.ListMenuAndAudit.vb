@@ -76,7 +76,7 @@ Partial Public Class frm_Edit
                     km_hrt = clsoncefile._m_hrtrt
                     ' Bytes 16–23 of the header buffer, trimmed, give the ANIMAL NO column and the
                     ' grouping key, so files with the same animal number are averaged together.
-                    AID = System.Text.Encoding.ASCII.GetString(clsoncefile.fm, 16, 8).ToString.Trim
+                    AID = System.Text.Encoding.ASCII.GetString(clsoncefile.fm, 16, 8).Trim
 
                     ' Each sum and count pair is created together, so the later lookups by AID
                     ' always find both entries.
@@ -103,13 +103,13 @@ Partial Public Class frm_Edit
                         ' and the part after it becomes TIME. Fields are read from fixed offsets
                         ' 16, 24, 32, 40 (8 bytes each) and 48 (31 bytes). SAMPLING is SMT divided
                         ' by 10, so 25 prints as 2.5.
-                        w_str = """" & Me.FileListView.SelectedItems(fileinx).Text.ToString.Trim & """" & "," & """" & clsoncefile.EXPTIME.Split(" ")(0).ToString.Trim & """" & "," & """" & clsoncefile.EXPTIME.Split(" ")(1).ToString.Trim & """" + "," + """" + System.Text.Encoding.ASCII.GetString(clsoncefile.fm, 16, 8).ToString.Trim & """" + "," + """" + System.Text.Encoding.ASCII.GetString(clsoncefile.fm, 24, 8).ToString.Trim & """" + "," + """" + System.Text.Encoding.ASCII.GetString(clsoncefile.fm, 32, 8).ToString.Trim & """" + "," + """" + System.Text.Encoding.ASCII.GetString(clsoncefile.fm, 40, 8).ToString.Trim & """" + "," + """" + System.Text.Encoding.ASCII.GetString(clsoncefile.fm, 48, 31).ToString.Trim & """" & "," & clsoncefile.SMT / 10
+                        w_str = """" & Me.FileListView.SelectedItems(fileinx).Text.Trim & """" & "," & """" & clsoncefile.EXPTIME.Split(" ")(0).Trim & """" & "," & """" & clsoncefile.EXPTIME.Split(" ")(1).Trim & """" + "," + """" + System.Text.Encoding.ASCII.GetString(clsoncefile.fm, 16, 8).Trim & """" + "," + """" + System.Text.Encoding.ASCII.GetString(clsoncefile.fm, 24, 8).Trim & """" + "," + """" + System.Text.Encoding.ASCII.GetString(clsoncefile.fm, 32, 8).Trim & """" + "," + """" + System.Text.Encoding.ASCII.GetString(clsoncefile.fm, 40, 8).Trim & """" + "," + """" + System.Text.Encoding.ASCII.GetString(clsoncefile.fm, 48, 31).Trim & """" & "," & clsoncefile.SMT / 10
                         m_ODict.Add(AID, w_str)
                     End If
                     If Not opt_mean Then
                         ' Same columns as the averaged prefix but untrimmed, followed by the
                         ' per-file HR, SBP, MBP and DBP.
-                        Dim strline As String = "" & """" & Me.FileListView.SelectedItems(fileinx).Text.ToString & """" & "," & """" & clsoncefile.EXPTIME.Split(" ")(0).ToString & """" & "," & """" & clsoncefile.EXPTIME.Split(" ")(1).ToString & """" + "," + """" + System.Text.Encoding.ASCII.GetString(clsoncefile.fm, 16, 8).ToString & """" + "," + """" + System.Text.Encoding.ASCII.GetString(clsoncefile.fm, 24, 8).ToString & """" + "," + """" + System.Text.Encoding.ASCII.GetString(clsoncefile.fm, 32, 8).ToString & """" + "," + """" + System.Text.Encoding.ASCII.GetString(clsoncefile.fm, 40, 8).ToString & """" + "," + """" + System.Text.Encoding.ASCII.GetString(clsoncefile.fm, 48, 31).ToString & """" & "," & clsoncefile.SMT / 10 & "," & km_hrt & "," & km_sbp & "," & IIf(clsoncefile.bpmf <> 0, km_mbp, 0) & "," & IIf(clsoncefile.bpmf <> 0, km_dbp, 0) & vbCrLf
+                        Dim strline As String = "" & """" & Me.FileListView.SelectedItems(fileinx).Text & """" & "," & """" & clsoncefile.EXPTIME.Split(" ")(0) & """" & "," & """" & clsoncefile.EXPTIME.Split(" ")(1) & """" + "," + """" + System.Text.Encoding.ASCII.GetString(clsoncefile.fm, 16, 8) & """" + "," + """" + System.Text.Encoding.ASCII.GetString(clsoncefile.fm, 24, 8) & """" + "," + """" + System.Text.Encoding.ASCII.GetString(clsoncefile.fm, 32, 8) & """" + "," + """" + System.Text.Encoding.ASCII.GetString(clsoncefile.fm, 40, 8) & """" + "," + """" + System.Text.Encoding.ASCII.GetString(clsoncefile.fm, 48, 31) & """" & "," & clsoncefile.SMT / 10 & "," & km_hrt & "," & km_sbp & "," & IIf(clsoncefile.bpmf <> 0, km_mbp, 0) & "," & IIf(clsoncefile.bpmf <> 0, km_dbp, 0) & vbCrLf
 
                         content.Append(strline)
                     Else
