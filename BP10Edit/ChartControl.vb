@@ -73,11 +73,9 @@ Public Class ChartControl
 
 
         SetFileProcessingInstance(fileProcessingInstance)
-        Dim countOfcount As Integer
         ' One _chart2 series is made per M_RADD entry, so each marker index has its own line
         ' series.
-        countOfcount = _fileProcessingInstance.M_RADD.Length
-        SetSeries(countOfcount, flag)
+        SetSeries(_fileProcessingInstance.M_RADD.Length, flag)
         flag = True
 
         For Each ser As DataVisualization.Charting.Series In _chart1.Series
@@ -192,9 +190,7 @@ Public Class ChartControl
     ''' The series name is built from the id, so skId = 1 clears "Sk1".
     ''' </summary>
     Public Sub RemoveSkLine(skId As Byte)
-        Dim lineName As String
-        lineName = "Sk" & skId
-        _chart1.Series(lineName).Points.Clear()
+        _chart1.Series("Sk" & skId).Points.Clear()
 
     End Sub
     ''' <summary>

@@ -102,19 +102,7 @@ Public Class Frm_Ani_Setting
     End Sub
 
     Private Sub bt_Save_Click(sender As System.Object, e As System.EventArgs) Handles bt_Save.Click
-        Dim byteStr As Byte()
-
-        byteStr = New Byte(32) {}
-        Dim start_pos As Integer
-        start_pos = 1
-
         Dim strTmp As String
-        Dim studyno As String = ""
-        Dim weightStr As String = ""
-        Dim sexageStr As String = ""
-        Dim commentStr As String = ""
-
-        strTmp = ""
 
         strTmp = Me.tb_animalNo.Text.Trim
         ' Trimming before writing means leading and trailing spaces are never stored in the
@@ -123,19 +111,15 @@ Public Class Frm_Ani_Setting
         frm_Edit.lb_no.Text = strTmp
 
 
-        studyno = Me.tb_studyNo.Text.Trim
-        copy_strTobytes(studyno, frm_Edit.openFile.fm, 24, 8)
+        copy_strTobytes(Me.tb_studyNo.Text.Trim, frm_Edit.openFile.fm, 24, 8)
 
-        weightStr = Me.tb_weight.Text.Trim
-        copy_strTobytes(weightStr, frm_Edit.openFile.fm, 32, 8)
+        copy_strTobytes(Me.tb_weight.Text.Trim, frm_Edit.openFile.fm, 32, 8)
 
-        sexageStr = Me.tb_sexage.Text.Trim
-        copy_strTobytes(sexageStr, frm_Edit.openFile.fm, 40, 8)
+        copy_strTobytes(Me.tb_sexage.Text.Trim, frm_Edit.openFile.fm, 40, 8)
 
-        commentStr = Me.tb_comment.Text.Trim
         ' The comment box allows 31 characters, so the last byte of this 32-byte field always ends
         ' up zero.
-        copy_strTobytes(commentStr, frm_Edit.openFile.fm, 48, 32)
+        copy_strTobytes(Me.tb_comment.Text.Trim, frm_Edit.openFile.fm, 48, 32)
 
 
         Me.Close()
@@ -153,7 +137,6 @@ Public Class Frm_Ani_Setting
         ' below. The invariant culture keeps "/" and ":" literal.
         test = DateTimePicker1.Value.ToString("yy/MM/ddHH:mm:ss", System.Globalization.CultureInfo.InvariantCulture)
         Dim byteStr As Byte()
-        byteStr = New Byte(16) {}
         Dim resetTimeMsgBox As DialogResult
         resetTimeMsgBox = MessageBox.Show("Do you want to Reset experiment time?", "Reset Time", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
         If (resetTimeMsgBox = System.Windows.Forms.DialogResult.Yes) Then

@@ -386,10 +386,7 @@ Partial Public Class frm_Edit
     ''' Right-aligns to a width of 15; a longer string is returned in full.
     ''' </summary>
     Private Function FixStrLength(ByVal str As String) As String
-        Dim newStr As String
-
-        newStr = String.Format("{0,15}", str)
-        Return newStr
+        Return String.Format("{0,15}", str)
     End Function
 
     Private Sub VzoominToolStripButton3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles VzoominToolStripButton3.Click
@@ -509,7 +506,6 @@ Partial Public Class frm_Edit
     Public Sub Write2File(ByVal fileName As String)
         Dim data() As Byte, bp_fm As Short
 
-        Dim MsgBoxValue As MsgBoxResult
         Dim dstr As String = Path.GetDirectoryName(fileName)
         Dim nstr As String = Path.GetFileNameWithoutExtension(fileName)
         Dim estr As String = Path.GetExtension(fileName)
@@ -519,8 +515,7 @@ Partial Public Class frm_Edit
             new_name_str = Path.Combine(dstr, String.Format("{0}_m{1}{2}", nstr, count, estr))
             count += 1
         End While
-        MsgBoxValue = MsgBox("Saved as：" + new_name_str, MsgBoxStyle.YesNo)
-        If MsgBoxValue = MsgBoxResult.No Then Return
+        If MsgBox("Saved as：" + new_name_str, MsgBoxStyle.YesNo) = MsgBoxResult.No Then Return
 
         ' Values come from the label texts and are doubled; a label of "120" stores 240. The
         ' labels must hold numbers, since this conversion runs outside the Try block.

@@ -126,9 +126,7 @@ Partial Public Class frm_Edit
 
         OpenFileDialog1.Filter = ""
 
-        Dim DResult As System.Windows.Forms.DialogResult = OpenFileDialog1.ShowDialog
-
-        If DResult = Windows.Forms.DialogResult.OK Then
+        If OpenFileDialog1.ShowDialog = Windows.Forms.DialogResult.OK Then
 
             If Not (System.IO.File.Exists(OpenFileDialog1.FileName)) Then
 
@@ -795,13 +793,9 @@ Partial Public Class frm_Edit
 
         Dim plotAreaheight As Integer = (chartHeight * area.InnerPlotPosition.Height / 100)
 
-        Dim x As Double
-
         Dim y As Double
 
         If (obj.X >= plotLeft AndAlso obj.X <= (plotLeft + plotAreawidth) AndAlso obj.Y >= plotTop AndAlso obj.Y <= (plotTop + plotAreaheight)) Then
-
-            x = ((obj.X - plotLeft) / plotAreawidth)
 
             y = ((obj.Y - plotTop) / plotAreaheight)
 

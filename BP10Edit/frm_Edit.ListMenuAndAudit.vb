@@ -221,14 +221,12 @@ Partial Public Class frm_Edit
 
     Private Sub MoveToRecycleToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles MoveToRecycleToolStripMenuItem.Click
         Dim FileName As String = ""
-        Dim msg As String
         Dim m_Item As ListViewItem
         Dim cmd As MsgBoxResult
         For Each m_Item In FileListView.SelectedItems
             FileName = folderPath & "\" & m_Item.Text
-            msg = m_Item.Text & " will be moved to the Recycle Bin."
             ' The user is asked once per file, and Cancel stops the remaining files.
-            cmd = MsgBox(msg, MsgBoxStyle.YesNoCancel)
+            cmd = MsgBox(m_Item.Text & " will be moved to the Recycle Bin.", MsgBoxStyle.YesNoCancel)
             If cmd = MsgBoxResult.Cancel Then
                 Exit Sub
             End If
@@ -249,11 +247,9 @@ Partial Public Class frm_Edit
 
     Private Sub RemoveFromListToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles RemoveFromListToolStripMenuItem.Click
         Dim m_Item As ListViewItem
-        Dim FileName As String = ""
         For Each m_Item In FileListView.SelectedItems
             ' Only the list entry goes; the file on disk is untouched.
             FileListView.Items.Remove(m_Item)
-            FileName = folderPath & "\" & m_Item.Text
         Next
         If (FileListView.Items.Count = 0) Then
             Clear()

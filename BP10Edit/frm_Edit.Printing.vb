@@ -13,8 +13,6 @@ Partial Public Class frm_Edit
     ''' when to stop.
     ''' </summary>
     Private Sub PrintDocument1_PrintPage(ByVal sender As System.Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
-        Dim rect As Rectangle = e.MarginBounds
-        Dim LineHeight As Double = 0.1
         Dim UseFont As New Font("Times New Roman", 12, FontStyle.Regular)
         Dim ForeBrush As New SolidBrush(Color.Black)
         Dim chart_rec As Rectangle = e.MarginBounds
