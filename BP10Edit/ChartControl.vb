@@ -106,11 +106,11 @@ Public Class ChartControl
         Next
         ' Sk0 is always drawn as a vertical segment from -100 to 50. Sk1 and the fitted curve are
         ' drawn only when flag1 is True.
-        _chart1.Series("Sk0").Points.AddXY(_fileProcessingInstance._sk0 * OndataInterval, -100)
-        _chart1.Series("Sk0").Points.AddXY(_fileProcessingInstance._sk0 * OndataInterval, 50)
+        _chart1.Series("Sk0").Points.AddXY(_fileProcessingInstance._sk0 * OndataInterval, MD_dll.CHART1SKL)
+        _chart1.Series("Sk0").Points.AddXY(_fileProcessingInstance._sk0 * OndataInterval, MD_dll.CHART1SKH)
         If flag1 = True Then
-            _chart1.Series("Sk1").Points.AddXY(_fileProcessingInstance._sk1 * OndataInterval, -100)
-            _chart1.Series("Sk1").Points.AddXY(_fileProcessingInstance._sk1 * OndataInterval, 50)
+            _chart1.Series("Sk1").Points.AddXY(_fileProcessingInstance._sk1 * OndataInterval, MD_dll.CHART1SKL)
+            _chart1.Series("Sk1").Points.AddXY(_fileProcessingInstance._sk1 * OndataInterval, MD_dll.CHART1SKH)
 
             ' Takes 4000 FittingArray entries. Negative entries are added with a NaN Y value
             ' instead of a plotted value.
@@ -163,8 +163,8 @@ Public Class ChartControl
             MD_dll.scaleFactor = 1
         End If
 
-        Dim newMinY As Double = -200.0 * MD_dll.scaleFactor
-        Dim newMaxY As Double = 800.0 * MD_dll.scaleFactor
+        Dim newMinY As Double = MD_dll.Chart1YMIN * MD_dll.scaleFactor
+        Dim newMaxY As Double = MD_dll.Chart1YMAX * MD_dll.scaleFactor
 
         ' Modify the min and max values of the Y axis
         _chart1.ChartAreas(0).AxisY2.Minimum = newMinY
@@ -201,8 +201,8 @@ Public Class ChartControl
         Dim lineName As String
         lineName = "Sk" & skId
         _chart1.Series(lineName).Points.Clear()
-        _chart1.Series(lineName).Points.AddXY(newSK * OndataInterval, -100)
-        _chart1.Series(lineName).Points.AddXY(newSK * OndataInterval, 50)
+        _chart1.Series(lineName).Points.AddXY(newSK * OndataInterval, MD_dll.CHART1SKL)
+        _chart1.Series(lineName).Points.AddXY(newSK * OndataInterval, MD_dll.CHART1SKH)
 
     End Sub
     Public Sub RemoveVerticalLine()

@@ -7,8 +7,8 @@ Public Class FileProcessing
     Private resultWord As resultStructure
     Public _aniInfo As animalInfoStructure
     Public Const dataLength As Integer = 4000
-    Public ad1(4000) As Int16
-    Public ad2(4000) As Int16
+    Public ad1(dataLength) As Int16
+    Public ad2(dataLength) As Int16
     Public fileBytes As Byte()
     Public _Sbp As Int16
     Public _Mbp As Int16

@@ -13,12 +13,12 @@ Partial Public Class frm_Edit
         If skMove = 1 Then
             ' The upper bound equals the X-axis maximum set in FileHandle, so only positions on
             ' the 4000-sample trace are taken.
-            If Math.Floor(avalue(1)) >= 0 And Math.Floor(avalue(1)) < (4000 * openFile.m_sanpling_interval) Then
+            If Math.Floor(avalue(1)) >= 0 And Math.Floor(avalue(1)) < (FileProcessing.dataLength * openFile.m_sanpling_interval) Then
                 openFile._sk0 = Math.Floor(avalue(1)) / openFile.m_sanpling_interval
             End If
             lb_sbp.ForeColor = Color.Red
         ElseIf skMove = 2 And mdbShowFlag Then
-            If Math.Floor(avalue(1)) >= 0 And Math.Floor(avalue(1)) < (4000 * openFile.m_sanpling_interval) Then
+            If Math.Floor(avalue(1)) >= 0 And Math.Floor(avalue(1)) < (FileProcessing.dataLength * openFile.m_sanpling_interval) Then
                 openFile._sk1 = Math.Floor(avalue(1)) / openFile.m_sanpling_interval
             End If
             lb_mdp.ForeColor = Color.Red
@@ -295,7 +295,7 @@ Partial Public Class frm_Edit
                     End Select
             End Select
             tss_md5.Text = "MD5 : " + openFile._md5
-            MD_dll.getFittingArray(openFile.FittingArray, 4000)
+            MD_dll.getFittingArray(openFile.FittingArray, FileProcessing.dataLength)
             ' The sampling interval comes from SMT: 40 gives 4 and 100 gives 10. When SMT is 0 or
             ' the result is 0, 4 is used, which keeps the axis and marker conversions from using
             ' zero.
@@ -311,10 +311,10 @@ Partial Public Class frm_Edit
             tss_Info.Text = "S:" & openFile._sk0 * openFile.m_sanpling_interval & "ms M:" & openFile._sk1 * openFile.m_sanpling_interval & "ms"
             ' The axis spans 4000 samples: 16000 at interval 4, with grid lines every 500 samples
             ' (2000).
-            Chart1.ChartAreas(0).AxisX.Maximum = 4000 * openFile.m_sanpling_interval
+            Chart1.ChartAreas(0).AxisX.Maximum = FileProcessing.dataLength * openFile.m_sanpling_interval
             Chart1.ChartAreas(0).AxisX.Minimum = 0
             Chart1.ChartAreas(0).AxisX.MajorGrid.Interval = 500 * openFile.m_sanpling_interval
-            Chart2.ChartAreas(0).AxisX.Maximum = 4000 * openFile.m_sanpling_interval
+            Chart2.ChartAreas(0).AxisX.Maximum = FileProcessing.dataLength * openFile.m_sanpling_interval
             chartControl.Set_OndataInterval(openFile.m_sanpling_interval)
             Chart1.ChartAreas(0).AxisX.Interval = (openFile.m_sanpling_interval)
             ' Starts from the full span, the value HzoominToolStripButton6 returns to after its
@@ -401,7 +401,7 @@ Partial Public Class frm_Edit
         If IsNothing(openFile) Then Return
 
         If zoomX = 500 * openFile.m_sanpling_interval Then
-            zoomX = 4000 * openFile.m_sanpling_interval
+            zoomX = FileProcessing.dataLength * openFile.m_sanpling_interval
         Else
             zoomX = zoomX - (500 * openFile.m_sanpling_interval)
         End If
@@ -452,7 +452,7 @@ Partial Public Class frm_Edit
                 openFile.SetBpValue(openFile._Sbp, openFile._Mbp, openFile._Dbp)
             End If
         End If
-        MD_dll.getFittingArray(openFile.FittingArray, 4000)
+        MD_dll.getFittingArray(openFile.FittingArray, FileProcessing.dataLength)
         chartControl.FillChart(openFile, chartIni, True)
         If openFile.bpmf = 0 Then
             lb_ddp.Visible = False
@@ -571,13 +571,13 @@ Partial Public Class frm_Edit
                     data = New Byte(8000 - 1) {}
                     ' pack8 packs 4000 samples into data; its first two bytes, read as Int16, give
                     ' how many bytes of data are written.
-                    MD_dll.pack8(4000, data(0), openFile.ad1)
+                    MD_dll.pack8(FileProcessing.dataLength, data(0), openFile.ad1)
                     len1 = BitConverter.ToInt16(data, 0)
                     For i = 0 To len1 - 1
                         bw.Write(data(i))
                     Next
                     data = New Byte(8000 - 1) {}
-                    MD_dll.pack8(4000, data(0), openFile.ad2)
+                    MD_dll.pack8(FileProcessing.dataLength, data(0), openFile.ad2)
                     len2 = BitConverter.ToInt16(data, 0)
                     For i = 0 To len2 - 1
                         bw.Write(data(i))

@@ -236,7 +236,7 @@ Partial Public Class frm_Edit
 
                 If e.KeyCode = Keys.Right Then
                     currentX = currentX + openFile.m_sanpling_interval
-                    If currentX > 4000 * openFile.m_sanpling_interval Then currentX = 4000 * openFile.m_sanpling_interval
+                    If currentX > FileProcessing.dataLength * openFile.m_sanpling_interval Then currentX = FileProcessing.dataLength * openFile.m_sanpling_interval
                 End If
                 ' avalue holds the two X coordinates of the vertical guide line; they are the same
                 ' value, which keeps the line upright when bound against bvalue.

@@ -38,7 +38,7 @@ Partial Public Class frm_Edit
         ' The label sits at x 774 and its value is drawn later at x 824 in the same 30-unit band
         ' above the frame.
         e.Graphics.DrawString("MD5 :", UseFont, ForeBrush, New Rectangle(774, 30, 100, 30))
-        e.Graphics.DrawString("BP-2010 Copyright 2010-2025 Milevan Biotechnology Co. Ltd.", UseFont, ForeBrush, New Rectangle(80, 30, 1069, 100))
+        e.Graphics.DrawString(MD_dll.COPYRIGHT, UseFont, ForeBrush, New Rectangle(80, 30, 1069, 100))
         ' Both zero and one selected item lead to the single-page path, which prints from openFile
         ' rather than from the selection.
         If FileListView.SelectedItems.Count = 0 Or FileListView.SelectedItems.Count = 1 Then
