@@ -91,7 +91,7 @@ Public Class Recordings
 End Class
 
 ''' <summary>
-''' The editor's jobs (SCOPE.md E1-E16) on its window: BP10Edit's default frm_Edit, the one its
+''' The editor's jobs on its window: BP10Edit's default frm_Edit, the one its
 ''' dialogs read, driven through its menu items, keys and handlers.
 ''' </summary>
 Public Class EditorTests
@@ -111,7 +111,7 @@ Public Class EditorTests
 
     ''' <summary>
     ''' Opens a scratch copy of rec1 in a folder named name and moves its SBP marker 30 samples
-    ''' right (key 1, Right, Enter), as E5 does; returns the folder.
+    ''' right (key 1, Right, Enter), as the marker test does; returns the folder.
     ''' </summary>
     Private Function OpenWithSbpMoved(name As String) As String
         Dim d = Recordings.Scratch(name, "rec1.dat")
@@ -165,7 +165,7 @@ Public Class EditorTests
     End Function
 
     <Fact>
-    Public Sub E1_OpenOneOrSeveralRecordings()
+    Public Sub OpenOneOrSeveralRecordings()
         Open(rec1)
         Assert.Equal({"A001", "MOUSE", "4", "BP2010A"}, {f.lb_no.Text.TrimEnd(ChrW(0)), f.lb_type.Text, f.lb_sense.Text, f.lb_devtype.Text})
         Assert.Equal({"130", "100", "85", "500"}, {f.lb_sbp.Text, f.lb_mdp.Text, f.lb_dbp.Text, f.lb_hr.Text})
@@ -178,7 +178,7 @@ Public Class EditorTests
     End Sub
 
     <Fact>
-    Public Sub E2_OpenFolderAndMoveThroughTheList()
+    Public Sub OpenFolderAndMoveThroughTheList()
         OpenFolder(Recordings.Folder)
         Dim names = f.FileListView.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text).ToList()
         Assert.Equal({"nopulse.dat", "rec1.dat", "rec2.dat", "rec3.dat"}, names.OrderBy(Function(n) n))
@@ -202,7 +202,7 @@ Public Class EditorTests
         [Call](f, "FileListView_MouseDown", f.FileListView, New MouseEventArgs(MouseButtons.Left, 1, item.X + 5, item.Y + item.Height \ 2, 0))
         Assert.EndsWith(names(2), f.Text)
         ' A recording in a subfolder is listed with that folder and a click opens it from there.
-        Dim d = Recordings.Scratch("E2", "rec3.dat")
+        Dim d = Recordings.Scratch("subfolder", "rec3.dat")
         Directory.CreateDirectory(Path.Combine(d, "sub"))
         File.Copy(rec1, Path.Combine(d, "sub", "rec1.dat"), True)
         OpenFolder(d)
@@ -212,7 +212,7 @@ Public Class EditorTests
     End Sub
 
     <Fact>
-    Public Sub E3_ResultsAndChartsShown()
+    Public Sub ResultsAndChartsShown()
         Open(rec1)
         Dim pressure = Ys("Pressure")
         Assert.Equal(4001, pressure.Length)
@@ -234,7 +234,7 @@ Public Class EditorTests
     End Sub
 
     <Fact>
-    Public Sub E4_ReanalyseWithDbpOnAndOffAndTheFittedCurve()
+    Public Sub ReanalyseWithDbpOnAndOffAndTheFittedCurve()
         Open(rec1)
         Key(Keys.D1, Keys.Right, Keys.Right, Keys.Enter)
         Assert.Equal(1802, f.openFile._sk0)
@@ -255,7 +255,7 @@ Public Class EditorTests
     End Sub
 
     <Fact>
-    Public Sub E5_MoveTheMarkersByKeysDoubleClickAndDrag()
+    Public Sub MoveTheMarkersByKeysDoubleClickAndDrag()
         Open(rec1)
         ' Key 1, 30 samples right, Enter: SBP at sample 1830 is 128, DBP (3 MBP - SBP) / 2 = 86.
         Key(Keys.D1)
@@ -295,7 +295,7 @@ Public Class EditorTests
     End Sub
 
     <Fact>
-    Public Sub E6_HorizontalAndVerticalZoom()
+    Public Sub HorizontalAndVerticalZoom()
         Open(rec1)
         Dim axis = f.Chart1.ChartAreas(0).AxisX
         Dim right = Function() axis.PixelPositionToValue(f.Chart1.Width)
@@ -312,8 +312,8 @@ Public Class EditorTests
     End Sub
 
     <Fact>
-    Public Sub E7_SaveTheEditedRecordingAsANewCopy()
-        Dim d = OpenWithSbpMoved("E7")
+    Public Sub SaveTheEditedRecordingAsANewCopy()
+        Dim d = OpenWithSbpMoved("save")
         Messages.Clear()
         Answer(Sub() Key(Keys.S), "Yes")
         Answer(Sub() f.SaveToolStripMenuItem.PerformClick(), "No")
@@ -326,7 +326,7 @@ Public Class EditorTests
     End Sub
 
     <Fact>
-    Public Sub E8_SaveTheADDataAsCsv()
+    Public Sub SaveTheADDataAsCsv()
         Open(rec1)
         Dim csv = Path.Combine(Recordings.ScratchRoot, "ad.csv")
         Answer(Sub() f.SaveADToolStripMenuItem.PerformClick(), dialog:=Pick(csv))
@@ -338,7 +338,7 @@ Public Class EditorTests
     End Sub
 
     <Fact>
-    Public Sub E9_EditTheAnimalInfoAndResetTheTime()
+    Public Sub EditTheAnimalInfoAndResetTheTime()
         Open(rec1)
         Dim shown = ""
         Answer(Sub() f.EditIDToolStripMenuItem.PerformClick(), dialog:=Sub(d)
@@ -369,7 +369,7 @@ Public Class EditorTests
     End Sub
 
     <Fact>
-    Public Sub E10_DisplaySettingsAreSavedInMySettings()
+    Public Sub DisplaySettingsAreSavedInMySettings()
         Open(rec1)
         Try
             Dim shown = ""
@@ -394,7 +394,7 @@ Public Class EditorTests
     End Sub
 
     <Fact>
-    Public Sub E11_ExportTheSelectedFilesAsDetailedOrMeanCsv()
+    Public Sub ExportTheSelectedFilesAsDetailedOrMeanCsv()
         OpenFolder(Recordings.Folder)
         f.SelectALLToolStripMenuItem.PerformClick()
         Dim detailed = Path.Combine(Recordings.ScratchRoot, "list.csv")
@@ -414,8 +414,8 @@ Public Class EditorTests
     End Sub
 
     <Fact>
-    Public Sub E12_SelectAllClearRemoveAndRecycle()
-        Dim d = Recordings.Scratch("E12", "rec1.dat", "rec2.dat", "rec3.dat")
+    Public Sub SelectAllClearRemoveAndRecycle()
+        Dim d = Recordings.Scratch("recycle", "rec1.dat", "rec2.dat", "rec3.dat")
         Dim trash = Path.Combine(Recordings.ScratchRoot, "data")
         Environment.SetEnvironmentVariable("XDG_DATA_HOME", trash)
         OpenFolder(d)
@@ -465,8 +465,8 @@ Public Class EditorTests
     End Function
 
     <Fact>
-    Public Sub E13_AuditTrailComparesExportsAndClears()
-        Dim d = OpenWithSbpMoved("E13")
+    Public Sub AuditTrailComparesExportsAndClears()
+        Dim d = OpenWithSbpMoved("audit")
         Answer(Sub() f.Save_ToolStripButton2.PerformClick(), "Yes")
         Open(Path.Combine(d, "rec1.dat"))
         ' The copy's study no. changed at its first byte (24), and byte 80 after the comment: one row, Study No.
@@ -487,7 +487,7 @@ Public Class EditorTests
     End Sub
 
     <Fact>
-    Public Sub E14_ReproduceAppliesTheCsvToTheOpenRecording()
+    Public Sub ReproduceAppliesTheCsvToTheOpenRecording()
         Open(rec1)
         Dim csv = Path.Combine(Recordings.ScratchRoot, "reproduce.csv")
         File.WriteAllLines(csv, {"""Detail"",""Souce File"",""Target File""", """Animal No."",""A001"",""B777""", """Comment"",""synthetic"",""left, right""", """DBP ON/OFF"",""ON"",""OFF""", """Sk0"",""1800"",""1830"""})
@@ -505,7 +505,7 @@ Public Class EditorTests
     End Sub
 
     <Fact>
-    Public Sub E15_PrintPageAndPreview()
+    Public Sub PrintPageAndPreview()
         OpenFolder(Recordings.Folder)
         ' One page of the open recording, drawn into a bitmap: the frame, the texts and both charts.
         Dim page As New Bitmap(1169, 827)
@@ -540,7 +540,7 @@ Public Class EditorTests
     End Sub
 
     <Fact>
-    Public Sub E16_ExitEndsTheProgram()
+    Public Sub ExitEndsTheProgram()
         ' The program as the README starts it; this window is hidden so that the keys go to that one.
         f.Hide()
         Dim p = Process.Start(New ProcessStartInfo("mono", "BP10Edit.exe") With {.WorkingDirectory = AppDomain.CurrentDomain.BaseDirectory, .UseShellExecute = False})
