@@ -1,7 +1,4 @@
 Imports System
-Imports MD_dll
-Imports BP10Edit.SignalOperator
-Imports BP10Edit.BPOperator
 
 Partial Public Class frm_Edit
     Inherits System.Windows.Forms.Form
