@@ -132,15 +132,15 @@ Public Class Frm_Ani_Setting
     End Sub
 
     Private Sub Button3_Click(sender As System.Object, e As System.EventArgs) Handles Button3.Click
-        Dim test As String
+        Dim timeText As String
         ' "yy/MM/dd" and "HH:mm:ss" are 8 characters each, giving exactly the 16 bytes copied
         ' below. The invariant culture keeps "/" and ":" literal.
-        test = DateTimePicker1.Value.ToString("yy/MM/ddHH:mm:ss", System.Globalization.CultureInfo.InvariantCulture)
+        timeText = DateTimePicker1.Value.ToString("yy/MM/ddHH:mm:ss", System.Globalization.CultureInfo.InvariantCulture)
         Dim byteStr As Byte()
         Dim resetTimeMsgBox As DialogResult
         resetTimeMsgBox = MessageBox.Show("Do you want to Reset experiment time?", "Reset Time", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
         If (resetTimeMsgBox = System.Windows.Forms.DialogResult.Yes) Then
-            byteStr = System.Text.Encoding.ASCII.GetBytes(test)
+            byteStr = System.Text.Encoding.ASCII.GetBytes(timeText)
 
             ' Overwrites header bytes 0–15, then passes the same bytes to openFile so that its
             ' EXPTIME can be shown in frm_Edit.tls_time.

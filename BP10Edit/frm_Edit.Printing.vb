@@ -20,18 +20,18 @@ Partial Public Class frm_Edit
         ' Value column offset: 140 + 120 + 30 = 290. Each value sits 150 units to the right of its
         ' label, in the same row.
         Dim lefty As Short = printY + 120 + 30
-        Dim bmp_file As String = ""
+        Dim page_file As String = ""
         Dim rect_x As Integer = 80
         Dim rect_y As Integer = 50
         Dim rect_w As Integer = 1069
         Dim rect_h As Integer = 497
-        Dim printr_bmp As New Pen(Color.Black, 2)
+        Dim frame_pen As New Pen(Color.Black, 2)
         ' Outer frame drawn from (80, 50), 1069 - 60 = 1009 wide and 720 tall. The 1000-wide
         ' charts at x 85 stay inside its right edge at 1089.
-        e.Graphics.DrawRectangle(printr_bmp, rect_x, rect_y, rect_w - 60, 720)
+        e.Graphics.DrawRectangle(frame_pen, rect_x, rect_y, rect_w - 60, 720)
         ' Horizontal rule at y 50 + 130 = 180 separates the text block (rows 60 to 150) from the
         ' charts, which start at y 181 or lower.
-        e.Graphics.DrawLine(printr_bmp, rect_x, rect_y + 130, rect_x + rect_w - 60, rect_y + 130)
+        e.Graphics.DrawLine(frame_pen, rect_x, rect_y + 130, rect_x + rect_w - 60, rect_y + 130)
         ' The label sits at x 774 and its value is drawn later at x 824 in the same 30-unit band
         ' above the frame.
         e.Graphics.DrawString("MD5 :", UseFont, ForeBrush, New Rectangle(774, 30, 100, 30))
@@ -104,11 +104,11 @@ Partial Public Class frm_Edit
             totleNum = FileListView.SelectedItems.Count
             ' pageNum selects which selected item this page shows, and the file path is built as
             ' folderPath plus a backslash plus the item text.
-            bmp_file = folderPath + "\" + (FileListView.SelectedItems(pageNum).Text)
-            Dim aFile As FileProcessing = New FileProcessing(bmp_file)
+            page_file = folderPath + "\" + (FileListView.SelectedItems(pageNum).Text)
+            Dim aFile As FileProcessing = New FileProcessing(page_file)
             ' When FileHandle returns False the handler exits before drawing anything.
             ' HasMorePages keeps its default of False, so the print job ends with this page.
-            If FileHandle(bmp_file) = False Then
+            If FileHandle(page_file) = False Then
                 Exit Sub
             End If
             e.Graphics.DrawString(FormatStr("DATE", True), UseFont, ForeBrush, New Rectangle(printY, 60, rect_w, 100))
