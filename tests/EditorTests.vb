@@ -541,12 +541,8 @@ Public Class EditorTests
 
     <Fact>
     Public Sub ExitEndsTheProgram()
-        ' The program as the README starts it; this window is hidden so that the keys go to that one.
-        f.Hide()
-        Dim p = Process.Start(New ProcessStartInfo("mono", "BP10Edit.exe") With {.WorkingDirectory = AppDomain.CurrentDomain.BaseDirectory, .UseShellExecute = False})
+        Dim p = StartTheProgram(Recordings.Scratch("exit"))
         Try
-            Xdotool("search --sync --onlyvisible --name ^BP10Edit$ windowfocus --sync")
-            Threading.Thread.Sleep(500)
             Xdotool("key alt+f")
             Threading.Thread.Sleep(500)
             Xdotool("key x")
@@ -557,6 +553,37 @@ Public Class EditorTests
             f.Show()
         End Try
     End Sub
+
+    <Fact>
+    Public Sub ClosingTheWindowKeepsTheSettingsForTheNextStart()
+        ' A first start: no settings saved yet.
+        Dim data = Recordings.Scratch("close")
+        Dim p = StartTheProgram(data)
+        Try
+            Xdotool("key alt+F4")
+            Assert.True(p.WaitForExit(10000))
+            Dim config = File.ReadAllText(Directory.GetFiles(data, "user.config", SearchOption.AllDirectories).Single())
+            Assert.Contains("<value>Black</value>", config)
+        Finally
+            If Not p.HasExited Then p.Kill()
+            f.Show()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Starts the program as the README does, its settings kept under dataHome, and focuses its
+    ''' window; this window is hidden so that the keys go to that one.
+    ''' </summary>
+    Private Function StartTheProgram(dataHome As String) As Process
+        f.Hide()
+        Pump(200)
+        Dim start = New ProcessStartInfo("mono", "BP10Edit.exe") With {.WorkingDirectory = AppDomain.CurrentDomain.BaseDirectory, .UseShellExecute = False}
+        start.EnvironmentVariables("XDG_DATA_HOME") = dataHome
+        Dim p = Process.Start(start)
+        Xdotool("search --sync --onlyvisible --name ^BP10Edit$ windowfocus --sync")
+        Threading.Thread.Sleep(500)
+        Return p
+    End Function
 
     <Fact>
     Public Sub ErrorPaths_BadFilesAreRefused()
